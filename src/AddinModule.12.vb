@@ -241,14 +241,14 @@ Partial Public Class AddinModule
           Dim newInstall As Boolean = False
           ' Only a missing value counts as a new install and shows the release notes once. A
           ' stored "5.2.6" or any other value suppresses them.
-          Dim instVer As String = Registry.GetValue("hkey_current_user\software\QuavoNix\CalmeDor", License.REGKEY_FIRSTRUN, "Not Found")
+          Dim instVer As String = Registry.GetValue("HKEY_CURRENT_USER\software\QuavoNix\CalmeDor", License.REGKEY_FIRSTRUN, "Not Found")
           If instVer = "5.2.6" Then ' was this installed before
             newInstall = False
           ElseIf instVer = "Not Found" Then
             newInstall = True
           End If
           If newInstall Then
-            Registry.SetValue("hkey_current_user\software\QuavoNix\CalmeDor", License.REGKEY_FIRSTRUN, "5.2.6")
+            Registry.SetValue("HKEY_CURRENT_USER\software\QuavoNix\CalmeDor", License.REGKEY_FIRSTRUN, "5.2.6")
             'First Run, returning versions
             Dim notes As Object = {"Enhancements:", _
                          "  Outlook Recurring Appointments - now finds a conference room for each meeting in a series when a single conference room isn't available for the entire series", _

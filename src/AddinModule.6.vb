@@ -13,7 +13,6 @@ Imports excel = Microsoft.Office.Interop.Excel
 Imports pptx = Microsoft.Office.Interop.PowerPoint
 Imports msprj = Microsoft.Office.Interop.MSProject
 Imports outlook = Microsoft.Office.Interop.Outlook
-Imports Microsoft.Office.Interop.Outlook.OlDefaultFolders
 
 Partial Public Class AddinModule
     Inherits AddinExpress.MSO.ADXAddinModule

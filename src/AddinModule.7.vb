@@ -14,11 +14,6 @@ Imports Microsoft.Office
 Imports Microsoft.Office.Core
 Imports Outlook = Microsoft.Office.Interop.Outlook
 Imports Word = Microsoft.Office.Interop.Word
-Imports Microsoft.Office.Interop.Word._Document
-Imports Microsoft.Office.Interop.Word._Application
-Imports Microsoft.Office.Interop.Word.Range
-Imports Microsoft.Office.Interop.Word.Document
-Imports Microsoft.Office.Interop.Word.Application
 Imports System.Threading.Thread
 Imports Excel = Microsoft.Office.Interop.Excel
 Imports AddinExpress

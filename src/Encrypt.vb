@@ -59,7 +59,7 @@ Module Encrypt
                     '== Replace lCharPos if its too big
                     lCharPos = 31 + (lCharPos - 126)
                 End If
-                sEncoded = sEncoded & Chr$(lCharPos)
+                sEncoded = sEncoded & Chr(lCharPos)
             Next lLoop
             sInfo = sEncoded
         Next lCount
@@ -105,7 +105,7 @@ Module Encrypt
                         sChar = 127 - (32 - sChar)
                     End If
                     ' Decrypt Each Character of this Text
-                    sDecoded = Chr$(sChar) & sDecoded
+                    sDecoded = Chr(sChar) & sDecoded
                     lTempKey = lTempKey - 1
                     If lTempKey < 1 Then
                         lTempKey = Len(sKey)

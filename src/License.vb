@@ -2,7 +2,7 @@ Option Compare Text
 
 Class License
     Private Const BYPASSONLINE As Boolean = True
-    Private Const REGISTRY_BASE As String = "hkey_current_user\software\QuavoNix\"
+    Private Const REGISTRY_BASE As String = "HKEY_CURRENT_USER\software\QuavoNix\"
     Friend Shared REGISTRY_PATH As String = REGISTRY_BASE & "CalmeDor"
     Private Const HARDCODE_EXPIRATION As Date = #9/1/2017#   'switch to force expiration
     Private Const REGKEY_EXPIRATIONDATE As String = "89"
@@ -13,6 +13,7 @@ Class License
     Private Const REGKEY_LASTUPDATECHECK As String = "lastcheckdate"
     Private Const REGKEY_UPDATEFREQUENCY As String = "updatefrequency"
     Private Const REGKEY_KEY As String = "ey"
+    Private Const REGKEY_TEMPLATELOCATION As String = "TemplateLocation"
     Friend Property installPath As String
 
 
@@ -152,6 +153,17 @@ Class License
         My.Settings.yin = formatDate(expirationDate)
         My.Settings.Save()
     End Sub
+    ''' <summary>
+    ''' The template location kept in the license store; empty when none is kept there.
+    ''' </summary>
+    Friend Function getTemplateLocation() As String
+        Return CStr(Microsoft.Win32.Registry.GetValue(REGISTRY_PATH, REGKEY_TEMPLATELOCATION, ""))
+    End Function
+
+    Friend Sub setTemplateLocation(a_location As String)
+        Microsoft.Win32.Registry.SetValue(REGISTRY_PATH, REGKEY_TEMPLATELOCATION, a_location, Microsoft.Win32.RegistryValueKind.String)
+    End Sub
+
     Friend Shared Function hasExpired() As Boolean
         Dim expired As Boolean = True
         Try
@@ -482,6 +494,8 @@ L0:
         Dim result As String = ""
         Dim Value64 As String = Nothing
         Dim Value32 As String = Nothing
+        ' A trailing separator names no key on Mono, so "...\CalmeDor 5.2.6\" is read as "...\CalmeDor 5.2.6".
+        a_subkey = a_subkey.TrimEnd("\"c)
         Try
             ' The 32-bit view is tried only when the subkey is absent from the 64-bit view or its
             ' value is empty. A missing value under an existing key throws in ToString and returns

@@ -1,0 +1,6 @@
+''' <summary>
+''' The window fillTemplate shows while it fills the agenda.
+''' </summary>
+Public Class Progress
+
+End Class
