@@ -78,7 +78,8 @@ Public Class Host
             Dim n = 1
             Dim hash = part.LastIndexOf("#"c)
             If hash > 0 AndAlso Integer.TryParse(part.Substring(hash + 1), n) Then part = part.Substring(0, hash) Else n = 1
-            Dim matches = scope.Where(Function(c) String.Equals(c.Caption.Trim(), part.Trim(), StringComparison.OrdinalIgnoreCase)).ToList()
+            Dim matches = scope.Where(Function(c) Not TypeOf c Is ADXRibbonMenuSeparator AndAlso Not TypeOf c Is ADXRibbonLabel AndAlso
+                                               String.Equals(c.Caption.Trim(), part.Trim(), StringComparison.OrdinalIgnoreCase)).ToList()
             If matches.Count < n Then Throw New ArgumentException("No visible control '" & path & "' on this ribbon.")
             target = matches(n - 1)
             scope = Visible(target)
@@ -171,7 +172,7 @@ Public Class Host
         For Each t In Tabs()
             sb.AppendLine("== Ribbon tab " & t.Caption)
             For Each g In t.Controls.Where(Function(c) c.Visible)
-                sb.AppendLine("  " & g.Caption & ": " & Render(g.Controls))
+                sb.AppendLine("  " & g.Caption.Replace("&&", "&") & ": " & Render(g.Controls))
             Next
         Next
         Dim insp = OutlookStandIn.Store.Current.ActiveInspector
@@ -199,7 +200,7 @@ Public Class Host
                 parts.Add(c.Caption)
             End If
         Next
-        Return String.Join(" | ", parts).Replace(": | ", ": ")
+        Return String.Join(" | ", parts).Replace(": | ", ": ").Replace("&&", "&")
     End Function
 
     Public Shared Function Describe(ByVal item As OutlookStandIn.ItemBase) As String

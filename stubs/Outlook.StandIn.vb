@@ -301,13 +301,6 @@ Namespace OutlookStandIn
             End Get
         End Property
 
-        ''' <summary>The recipient type a newly added recipient gets.</summary>
-        Friend Overridable ReadOnly Property DefaultRecipientType As Integer
-            Get
-                Return 1
-            End Get
-        End Property
-
         Public Sub Display(Optional ByVal Modal As Object = Nothing)
             Store.Activate(CType(GetInspector, Inspector))
         End Sub
@@ -329,6 +322,7 @@ Namespace OutlookStandIn
 
         ''' <summary>Sends the item unless an add-in cancels the send; the window closes.</summary>
         Public Sub Send()
+            Recipients.ResolveAll()
             If Not Store.Sending(Me) Then Return
             _sent = True
             Save()
@@ -907,15 +901,15 @@ Namespace OutlookStandIn
     Public Class Recipients
         Implements Outlook.Recipients
 
-        Private ReadOnly _owner As ItemBase
+        Friend ReadOnly Owner As ItemBase
         Friend ReadOnly List As New List(Of Recipient)
 
         Friend Sub New(ByVal owner As ItemBase)
-            _owner = owner
+            Me.Owner = owner
         End Sub
 
         Public Function Add(ByVal Name As String) As Outlook.Recipient Implements Outlook.Recipients.Add
-            Dim r As New Recipient(_owner.Store, Me, Name, _owner.DefaultRecipientType)
+            Dim r As New Recipient(Owner.Store, Me, Name, 1)
             List.Add(r)
             Return r
         End Function
@@ -951,7 +945,7 @@ Namespace OutlookStandIn
 
         Friend Sub Read(ByVal value As String)
             Dim p = value.Split("|"c).Select(Function(x) x.Trim()).ToArray()
-            Dim r As New Recipient(_owner.Store, Me, p(0), _owner.DefaultRecipientType)
+            Dim r As New Recipient(Owner.Store, Me, p(0), 1)
             If p.Length > 1 Then r.Type = Recipient.ParseType(p(1))
             If p.Length > 2 Then r.MeetingResponseStatus = CType([Enum].Parse(GetType(Outlook.OlResponseStatus), "olResponse" & p(2), True), Outlook.OlResponseStatus)
             r.Resolve()
@@ -1042,15 +1036,9 @@ Namespace OutlookStandIn
         End Function
 
         Friend Function Format() As String
-            Dim names = If(TypeOf _owner Is Recipients AndAlso IsMailOwner(), MailTypeNames, TypeNames)
+            Dim names = If(TypeOf _owner.Owner Is MailItem, MailTypeNames, TypeNames)
             Dim resp = MeetingResponseStatus.ToString().Substring("olResponse".Length).ToLowerInvariant()
             Return _name & " | " & names(Type) & " | " & resp
-        End Function
-
-        Private Function IsMailOwner() As Boolean
-            Return _store.Items.OfType(Of MailItem)().Any(Function(m) m.Recipients Is _owner) OrElse
-                   Not _store.Items.OfType(Of AppointmentItem)().Concat(_store.Exceptions).Any(Function(a) a.Recipients Is _owner) AndAlso
-                   Not _store.Items.OfType(Of TaskItem)().Any(Function(t) t.Recipients Is _owner) AndAlso False
         End Function
     End Class
 

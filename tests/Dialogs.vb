@@ -61,7 +61,9 @@ Public Class Dialogs
 
     ''' <summary>Clicks the button of a window with this text.</summary>
     Public Shared Sub Press(ByVal f As Form, ByVal buttonText As String)
-        All(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = buttonText).PerformClick()
+        Dim b = All(f).OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = buttonText AndAlso x.Visible)
+        ' As the mouse does: Mono's PerformClick ignores a button of a window shown again with ShowDialog.
+        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(b, {EventArgs.Empty})
     End Sub
 
     ''' <summary>Every control of a window, nested ones too.</summary>

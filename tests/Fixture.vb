@@ -7,7 +7,8 @@ Imports Xunit
 Friend Module Fixture
     Public Const FirstRunKey As String = "HKEY_CURRENT_USER\software\QuavoNix\CalmeDor"
 
-    ''' <summary>A store: Outlook at the given version, people, rooms, lists, one meeting (A1), a mail (M1).</summary>
+    ''' <summary>A store: Outlook at the given version, people, rooms, nested lists, meetings A1 to A3
+    ''' (A3 weekly), a received mail M1 and an unsent mail M2.</summary>
     Public Function SampleStore(Optional ByVal version As String = "16.0.4266") As String
         Return "version: " & version & "
 user: Ann Organizer <ann@example.com>
@@ -15,21 +16,23 @@ user: Ann Organizer <ann@example.com>
 [person] Bob Jones <bob@example.com>
 [person] Carol White <carol@example.com>
 [person] Dan Brown <dan@example.com>
+[person] Erin Green <erin@example.com>
 [room] Room Alpha <alpha@example.com>
 busy: 2026-12-17 10:00 to 2026-12-17 11:00
 [room] Room Beta <beta@example.com>
+[room] Room Delta <delta@example.com>
+busy: 2026-12-24 09:30 to 2026-12-24 10:15
 [list] Design Team <design@example.com>
 member: Dan Brown
 member: Writers
 [list] Writers <writers@example.com>
 member: Erin Green
-[person] Erin Green <erin@example.com>
 [appointment] A1
 subject: Project Kickoff
 start: 2026-12-17 10:00
 end: 2026-12-17 11:00
 location: Room Beta
-organizer: Ann Organizer
+categories: Planning
 timezone: Eastern Standard Time
 meetingstatus: Meeting
 recipient: Ann Organizer | required | organized
@@ -37,6 +40,22 @@ recipient: Bob Jones | required | accepted
 recipient: Carol White | optional | tentative
 recipient: Design Team | required | none
 body: Kickoff notes.
+[appointment] A2
+subject: Budget Review
+start: 2026-12-18 14:00
+end: 2026-12-18 15:00
+location: Board room
+meetingstatus: Meeting
+recipient: Ann Organizer | required | organized
+recipient: Bob Jones | required | declined
+recipient: Room Alpha | resource | declined
+[appointment] A3
+subject: Weekly Status
+start: 2026-12-17 10:00
+end: 2026-12-17 11:00
+recurrence: weekly 3
+meetingstatus: Meeting
+recipient: Ann Organizer | required | organized
 [mail] M1
 subject: Draft report
 sender: Bob Jones <bob@example.com>
@@ -44,6 +63,10 @@ recipient: Ann Organizer | to
 recipient: Carol White | cc
 sent: true
 body: Please review the draft.
+[mail] M2
+subject: Figures
+recipient: Bob Jones | to
+body: The figures are attached.
 "
     End Function
 
@@ -68,9 +91,27 @@ body: Please review the draft.
 
     ''' <summary>Starts Outlook on a new store file holding storeText, the way the example does.</summary>
     Public Function StartOutlook(Optional ByVal storeText As String = Nothing) As Host
-        Dim file = Path.Combine(TempDir(), "store.txt")
-        IO.File.WriteAllText(file, If(storeText, SampleStore()))
-        Return New Host("outlook", file)
+        StoreFile = Path.Combine(TempDir(), "store.txt")
+        IO.File.WriteAllText(StoreFile, If(storeText, SampleStore()))
+        Return New Host("outlook", StoreFile)
+    End Function
+
+    ''' <summary>The store file of the last start.</summary>
+    Public StoreFile As String
+
+    ''' <summary>The item open in Outlook.</summary>
+    Public Function OpenItem() As OutlookStandIn.ItemBase
+        Return CType(OutlookStandIn.Store.Current.ActiveInspector.CurrentItem, OutlookStandIn.ItemBase)
+    End Function
+
+    ''' <summary>The names of the open item's recipients, in order.</summary>
+    Public Function RecipientNames() As String
+        Return String.Join(", ", OpenItem().Recipients.Cast(Of Microsoft.Office.Interop.Outlook.Recipient)().Select(Function(r) r.Name))
+    End Function
+
+    ''' <summary>The add-in as its own class, for its rules.</summary>
+    Public Function AddIn(ByVal h As Host) As Global.CalmeDor.AddinModule
+        Return CType(h.AddIn, Global.CalmeDor.AddinModule)
     End Function
 
     Public ReadOnly Property Settings As Global.CalmeDor.My.MySettings
