@@ -255,6 +255,8 @@ Partial Public Class AddinModule
 
                 objWord.Close(SaveChanges:=False)
                 objWord = Nothing
+                ' Filling the pick lists copied one to the clipboard, so the body goes back on it.
+                copyRTFBody(apptItem)
 
                 ' Word is quit only when makeNewApp comes back True, so an instance the user
                 ' already had open stays running.

@@ -127,8 +127,10 @@ Namespace WordStandIn
             If d Is Nothing Then
                 d = New Document(_app)
                 d.Load(full)
-                d.OpenedReadOnly = Given([ReadOnly]) AndAlso CBool([ReadOnly])
-                d.SetPath(full)
+                ' A file another Word has open is opened read-only, as Word offers.
+                Dim elsewhere = Application.Instances.Any(Function(a) a IsNot _app AndAlso a.Docs.Any(Function(x) String.Equals(x.FullName, full, StringComparison.OrdinalIgnoreCase)))
+                d.OpenedReadOnly = (Given([ReadOnly]) AndAlso CBool([ReadOnly])) OrElse elsewhere
+                d.SetPath(full, Not d.OpenedReadOnly)
                 _app.Docs.Add(d)
             End If
             If Not Given(AddToRecentFiles) OrElse CBool(AddToRecentFiles) Then RecentFiles.Remember(full)
@@ -187,13 +189,15 @@ Namespace WordStandIn
             _full = name
         End Sub
 
-        Friend Sub SetPath(ByVal full As String)
+        Friend Sub SetPath(ByVal full As String, Optional ByVal lock As Boolean = True)
             _full = full
             _name = System.IO.Path.GetFileName(full)
+            _onDisk = True
             ' Word keeps an open file locked against other writers.
             If _lock IsNot Nothing Then _lock.Dispose()
-            _lock = New FileStream(full, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.Read)
+            _lock = If(lock, New FileStream(full, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.Read), Nothing)
         End Sub
+        Private _onDisk As Boolean
 
         Public ReadOnly Property Name As String Implements Word._Document.Name
             Get
@@ -209,7 +213,7 @@ Namespace WordStandIn
 
         Public ReadOnly Property Path As String Implements Word._Document.Path
             Get
-                If _lock Is Nothing Then Return ""
+                If Not _onDisk Then Return ""
                 Return System.IO.Path.GetDirectoryName(_full)
             End Get
         End Property
@@ -281,7 +285,8 @@ Namespace WordStandIn
         End Sub
 
         Public Sub Save() Implements Word._Document.Save
-            If _lock Is Nothing Then Throw New COMException("This document has not been saved yet: use Save As.")
+            If Not _onDisk Then Throw New COMException("This document has not been saved yet: use Save As.")
+            If _lock Is Nothing Then Throw New COMException("This file is read-only.")
             Dim bytes = System.Text.Encoding.UTF8.GetBytes(FileText())
             _lock.SetLength(0)
             _lock.Write(bytes, 0, bytes.Length)
@@ -310,7 +315,16 @@ Namespace WordStandIn
         ''' <summary>The text as Word shows it: cells split by " | ", rows and paragraphs on lines.</summary>
         Public ReadOnly Property Text As String
             Get
-                Return Story.Visible(0, Story.Length - 1).Replace(vbCr & ChrW(7) & vbCr & ChrW(7), vbCrLf).Replace(vbCr & ChrW(7), " | ").Replace(vbCr, vbCrLf).Replace(ChrW(11), vbCrLf)
+                Dim sb As New System.Text.StringBuilder()
+                Dim shown = Story.Chars.ToString().Substring(0, Story.Length - 1).Where(Function(c) Not Story.IsMarker(c) OrElse c = Story.CellEnd OrElse c = Story.RowEnd).ToArray()
+                For i = 0 To shown.Length - 1
+                    Select Case shown(i)
+                        Case Story.CellEnd : If i + 1 >= shown.Length OrElse shown(i + 1) <> Story.RowEnd Then sb.Append(" | ")
+                        Case Story.RowEnd, vbCr, ChrW(11) : sb.Append(vbCrLf)
+                        Case Else : sb.Append(shown(i))
+                    End Select
+                Next
+                Return sb.ToString()
             End Get
         End Property
 
@@ -348,7 +362,11 @@ Namespace WordStandIn
         Friend Sub Load(ByVal path As String)
             Dim full = Normalize(path)
             If Not File.Exists(full) Then Throw New COMException("Sorry, we couldn't find your file. Was it moved, renamed, or deleted? (" & path & ")")
-            Dim lines = File.ReadAllText(full).Replace(vbCrLf, vbLf).Split(vbLf)
+            Dim text As String
+            Using r As New StreamReader(New FileStream(full, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                text = r.ReadToEnd()
+            End Using
+            Dim lines = text.Replace(vbCrLf, vbLf).Split(vbLf)
             Dim i = 0
             While i < lines.Length AndAlso lines(i) <> "---"
                 If lines(i).StartsWith("property:") Then
@@ -533,11 +551,14 @@ Namespace WordStandIn
             End Get
         End Property
 
+        ''' <summary>One Find a selection, so its settings last from one use to the next.</summary>
         Public ReadOnly Property Find As Word.Find Implements Word.Selection.Find
             Get
-                Return New Find(_doc, Me)
+                If _find Is Nothing Then _find = New Find(_doc, Me)
+                Return _find
             End Get
         End Property
+        Private _find As Find
 
         Public ReadOnly Property Tables As Word.Tables Implements Word.Selection.Tables
             Get
@@ -805,6 +826,7 @@ Namespace WordStandIn
 
         Public Function Execute(Optional ByVal FindText As Object = Nothing, Optional ByVal MatchCase As Object = Nothing, Optional ByVal MatchWholeWord As Object = Nothing, Optional ByVal MatchWildcards As Object = Nothing, Optional ByVal MatchSoundsLike As Object = Nothing, Optional ByVal MatchAllWordForms As Object = Nothing, Optional ByVal Forward As Object = Nothing, Optional ByVal Wrap As Object = Nothing, Optional ByVal Format As Object = Nothing, Optional ByVal ReplaceWith As Object = Nothing, Optional ByVal Replace As Object = Nothing) As Boolean Implements Word.Find.Execute
             Dim what = If(Documents.Given(FindText), CStr(FindText), Text)
+            If what = "" Then Return False
             Dim withText = Story.Normalize(If(Documents.Given(ReplaceWith), CStr(ReplaceWith), Replacement.Text))
             Dim cmp = If(Documents.Given(MatchCase) AndAlso CBool(MatchCase), StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase)
             Dim st = _doc.Story

@@ -86,8 +86,22 @@ body: The figures are attached.
         Else
             Registry.SetValue(FirstRunKey, "FirstRun", "5.2.6")
         End If
-        WordStandIn.Application.Instances.Clear()
+        For Each app In WordStandIn.Application.Instances.ToList()
+            app.Quit()
+        Next
+        ' The template where AddinInitialize's default points, as the installer puts it.
+        Dim folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "CalmeDor")
+        If Directory.Exists(folder) Then Directory.Delete(folder, True)
+        Directory.CreateDirectory(folder)
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Templates", "MEETING_AGENDA_RAID.dotx"), Path.Combine(folder, "MEETING_AGENDA_RAID.dotx"))
     End Sub
+
+    ''' <summary>The folder agendas are saved in.</summary>
+    Public ReadOnly Property AgendaFolder As String
+        Get
+            Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "CalmeDor")
+        End Get
+    End Property
 
     ''' <summary>Starts Outlook on a new store file holding storeText, the way the example does.</summary>
     Public Function StartOutlook(Optional ByVal storeText As String = Nothing) As Host
