@@ -970,8 +970,12 @@ Namespace WordStandIn
             PlaceholderText = If(Documents.Given(Text), CStr(Text), "")
             If ShowingPlaceholder OrElse EndPos = StartPos + 1 Then
                 If EndPos > StartPos + 1 Then Story.RemoveSpan(StartPos + 1, EndPos)
+                Dim sel = Doc.Selection
+                Dim cursorInside = sel.S > StartPos AndAlso sel.E <= EndPos
                 Story.InsertRaw(EndPos, PlaceholderText)
                 ShowingPlaceholder = PlaceholderText <> ""
+                ' As in Word, a cursor in a control showing its placeholder has all of it selected.
+                If cursorInside Then sel.SetSpan(StartPos + 1, EndPos)
             End If
         End Sub
 

@@ -54,7 +54,7 @@ body: Join online: https://meet.example.com/kickoff
                           "Online: Join Online Meeting",
                           "Required: Ann Organizer; Bob Jones; Design Team", "Optional: Carol White",
                           "Invitees (5): " & ChrW(&H2610) & "Ann Organizer, " & ChrW(&H2610) & "Bob Jones, " & ChrW(&H2610) & "Carol White, " & ChrW(&H2610) & "Dan Brown, " & ChrW(&H2610) & "Erin Green " & vbCrLf,
-                          "Action | Choose Assignee | Select Date | " & vbCrLf,
+                          "Type the action | Choose Assignee | Select Date | " & vbCrLf,
                           "NOTES" & vbCrLf & "Agenda for the kickoff." & vbCrLf & "Toll free: (800) 555-0199"}
             Assert.Contains(line, text)
         Next
