@@ -167,9 +167,22 @@ Namespace Microsoft.Office.Interop.Outlook
         ReadOnly Property Count As Integer
     End Interface
 
-    Public Interface _AppointmentItem
+    ''' <summary>The members every item interface of the interop assembly declares again.</summary>
+    Public Interface _ItemCommon
         Property Subject As String
         Property Body As String
+        ReadOnly Property Recipients As Recipients
+        ReadOnly Property Attachments As Attachments
+        ReadOnly Property GetInspector As Inspector
+        ReadOnly Property EntryID As String
+        Sub Display(Optional ByVal Modal As Object = Nothing)
+        Sub Close(ByVal SaveMode As OlInspectorClose)
+        Sub Save()
+        Sub Send()
+    End Interface
+
+    Public Interface _AppointmentItem
+        Inherits _ItemCommon
         Property Start As Date
         Property [End] As Date
         Property Location As String
@@ -177,7 +190,6 @@ Namespace Microsoft.Office.Interop.Outlook
         Property Categories As String
         Property AllDayEvent As Boolean
         Property Duration As Integer
-        ReadOnly Property EntryID As String
         Property StartInStartTimeZone As Date
         Property StartTimeZone As TimeZone
         Property OptionalAttendees As String
@@ -188,14 +200,7 @@ Namespace Microsoft.Office.Interop.Outlook
         Property BusyStatus As OlBusyStatus
         Property ResponseRequested As Boolean
         ReadOnly Property IsRecurring As Boolean
-        ReadOnly Property Recipients As Recipients
-        ReadOnly Property Attachments As Attachments
-        ReadOnly Property GetInspector As Inspector
         Function GetRecurrencePattern() As RecurrencePattern
-        Sub Display(Optional ByVal Modal As Object = Nothing)
-        Sub Close(ByVal SaveMode As OlInspectorClose)
-        Sub Save()
-        Sub Send()
     End Interface
 
     Public Interface AppointmentItem
@@ -203,20 +208,12 @@ Namespace Microsoft.Office.Interop.Outlook
     End Interface
 
     Public Interface _MailItem
-        Property Subject As String
-        Property Body As String
+        Inherits _ItemCommon
         Property HTMLBody As String
         Property BodyFormat As OlBodyFormat
         ReadOnly Property SenderEmailAddress As String
         ReadOnly Property [Class] As OlObjectClass
-        ReadOnly Property Recipients As Recipients
-        ReadOnly Property Attachments As Attachments
-        ReadOnly Property GetInspector As Inspector
         Function Forward() As MailItem
-        Sub Display(Optional ByVal Modal As Object = Nothing)
-        Sub Close(ByVal SaveMode As OlInspectorClose)
-        Sub Save()
-        Sub Send()
     End Interface
 
     Public Interface MailItem
@@ -224,16 +221,12 @@ Namespace Microsoft.Office.Interop.Outlook
     End Interface
 
     Public Interface _TaskItem
-        Property Subject As String
-        Property Body As String
+        Inherits _ItemCommon
         Property StartDate As Date
         Property DueDate As Date
         Property ReminderSet As Boolean
         Property ReminderTime As Date
         ReadOnly Property UserProperties As UserProperties
-        Sub Display(Optional ByVal Modal As Object = Nothing)
-        Sub Close(ByVal SaveMode As OlInspectorClose)
-        Sub Save()
     End Interface
 
     Public Interface TaskItem

@@ -245,6 +245,8 @@ Namespace OutlookStandIn
 
     ''' <summary>What the three kinds of item share: identity, body, recipients, saving.</summary>
     Public MustInherit Class ItemBase
+        Implements Outlook._ItemCommon
+
         Friend ReadOnly Store As Store
         Friend EntryIDValue As String
         Private _saved As List(Of String)
@@ -257,15 +259,15 @@ Namespace OutlookStandIn
             Me.Store = store
         End Sub
 
-        Public ReadOnly Property EntryID As String
+        Public ReadOnly Property EntryID As String Implements Outlook._ItemCommon.EntryID
             Get
                 Return EntryIDValue
             End Get
         End Property
 
-        Public Property Subject As String = ""
+        Public Property Subject As String = "" Implements Outlook._ItemCommon.Subject
 
-        Public Property Body As String
+        Public Property Body As String Implements Outlook._ItemCommon.Body
             Get
                 If _editor IsNot Nothing Then Return _editor.PlainText
                 Return _body
@@ -277,8 +279,20 @@ Namespace OutlookStandIn
             End Set
         End Property
 
-        Public ReadOnly Property Recipients As New Recipients(Me)
-        Public ReadOnly Property Attachments As New Attachments()
+        Friend ReadOnly RecipientList As New Recipients(Me)
+        Friend ReadOnly AttachmentList As New Attachments()
+
+        Public ReadOnly Property Recipients As Outlook.Recipients Implements Outlook._ItemCommon.Recipients
+            Get
+                Return RecipientList
+            End Get
+        End Property
+
+        Public ReadOnly Property Attachments As Outlook.Attachments Implements Outlook._ItemCommon.Attachments
+            Get
+                Return AttachmentList
+            End Get
+        End Property
 
         ''' <summary>True once sent (mails and meetings).</summary>
         Public ReadOnly Property Sent As Boolean
@@ -294,24 +308,24 @@ Namespace OutlookStandIn
             End Get
         End Property
 
-        Public ReadOnly Property GetInspector As Outlook.Inspector
+        Public ReadOnly Property GetInspector As Outlook.Inspector Implements Outlook._ItemCommon.GetInspector
             Get
                 If _inspector Is Nothing Then _inspector = New Inspector(Me)
                 Return _inspector
             End Get
         End Property
 
-        Public Sub Display(Optional ByVal Modal As Object = Nothing)
+        Public Sub Display(Optional ByVal Modal As Object = Nothing) Implements Outlook._ItemCommon.Display
             Store.Activate(CType(GetInspector, Inspector))
         End Sub
 
-        Public Sub Close(ByVal SaveMode As Outlook.OlInspectorClose)
+        Public Sub Close(ByVal SaveMode As Outlook.OlInspectorClose) Implements Outlook._ItemCommon.Close
             If SaveMode = Outlook.OlInspectorClose.olSave Then Save()
             If SaveMode = Outlook.OlInspectorClose.olDiscard AndAlso _saved IsNot Nothing Then Revert()
             If _inspector IsNot Nothing Then Store.CloseInspector(_inspector)
         End Sub
 
-        Public Overridable Sub Save()
+        Public Overridable Sub Save() Implements Outlook._ItemCommon.Save
             If EntryIDValue Is Nothing Then
                 EntryIDValue = Store.NewId()
                 Store.Items.Add(Me)
@@ -321,8 +335,8 @@ Namespace OutlookStandIn
         End Sub
 
         ''' <summary>Sends the item unless an add-in cancels the send; the window closes.</summary>
-        Public Sub Send()
-            Recipients.ResolveAll()
+        Public Sub Send() Implements Outlook._ItemCommon.Send
+            RecipientList.ResolveAll()
             If Not Store.Sending(Me) Then Return
             _sent = True
             Save()
@@ -355,8 +369,8 @@ Namespace OutlookStandIn
         Protected Overridable Sub Reset()
             Subject = ""
             Body = ""
-            Recipients.Clear()
-            Attachments.Clear()
+            RecipientList.Clear()
+            AttachmentList.Clear()
             _sent = False
         End Sub
 
@@ -365,8 +379,8 @@ Namespace OutlookStandIn
             Select Case key
                 Case "subject" : Subject = value
                 Case "body" : Body = If(Body = "", value, Body & vbCrLf & value)
-                Case "recipient" : Recipients.Read(value)
-                Case "attachment" : Attachments.Read(value)
+                Case "recipient" : RecipientList.Read(value)
+                Case "attachment" : AttachmentList.Read(value)
                 Case "sent" : _sent = Boolean.Parse(value)
                 Case Else : Throw New FormatException("Unknown key '" & key & "' in " & TypeName(Me))
             End Select
@@ -374,10 +388,10 @@ Namespace OutlookStandIn
 
         Friend Overridable Sub Write(ByVal l As List(Of String))
             l.Add("subject: " & Subject)
-            For Each r In Recipients.List
+            For Each r In RecipientList.List
                 l.Add("recipient: " & r.Format())
             Next
-            For Each a In Attachments.List
+            For Each a In AttachmentList.List
                 l.Add("attachment: " & a.Format())
             Next
             If _sent Then l.Add("sent: true")
@@ -473,7 +487,7 @@ Namespace OutlookStandIn
 
         Private ReadOnly Property AttendeeNames(ByVal type As Outlook.OlMeetingRecipientType) As String
             Get
-                Return String.Join("; ", Recipients.List.Where(Function(r) r.Type = type).Select(Function(r) r.Name))
+                Return String.Join("; ", RecipientList.List.Where(Function(r) r.Type = type).Select(Function(r) r.Name))
             End Get
         End Property
 
@@ -496,7 +510,7 @@ Namespace OutlookStandIn
         End Property
 
         Private Sub SetAttendees(ByVal names As String, ByVal type As Outlook.OlMeetingRecipientType)
-            For Each r In Recipients.List.Where(Function(x) x.Type = type).ToList()
+            For Each r In RecipientList.List.Where(Function(x) x.Type = type).ToList()
                 r.Delete()
             Next
             For Each n In Split(names, ";").Select(Function(x) x.Trim()).Where(Function(x) x <> "")
@@ -630,56 +644,6 @@ Namespace OutlookStandIn
             If Not ResponseRequested Then l.Add("responserequested: false")
         End Sub
 
-#Region "Interface members shared with the other items"
-        Private Property ISubject As String Implements Outlook._AppointmentItem.Subject
-            Get
-                Return Subject
-            End Get
-            Set(ByVal value As String)
-                Subject = value
-            End Set
-        End Property
-        Private Property IBody As String Implements Outlook._AppointmentItem.Body
-            Get
-                Return Body
-            End Get
-            Set(ByVal value As String)
-                Body = value
-            End Set
-        End Property
-        Private ReadOnly Property IEntryID As String Implements Outlook._AppointmentItem.EntryID
-            Get
-                Return EntryID
-            End Get
-        End Property
-        Private ReadOnly Property IRecipients As Outlook.Recipients Implements Outlook._AppointmentItem.Recipients
-            Get
-                Return Recipients
-            End Get
-        End Property
-        Private ReadOnly Property IAttachments As Outlook.Attachments Implements Outlook._AppointmentItem.Attachments
-            Get
-                Return Attachments
-            End Get
-        End Property
-        Private ReadOnly Property IGetInspector As Outlook.Inspector Implements Outlook._AppointmentItem.GetInspector
-            Get
-                Return GetInspector
-            End Get
-        End Property
-        Private Sub IDisplay(Optional ByVal Modal As Object = Nothing) Implements Outlook._AppointmentItem.Display
-            Display(Modal)
-        End Sub
-        Private Sub IClose(ByVal SaveMode As Outlook.OlInspectorClose) Implements Outlook._AppointmentItem.Close
-            Close(SaveMode)
-        End Sub
-        Private Sub ISave() Implements Outlook._AppointmentItem.Save
-            Save()
-        End Sub
-        Private Sub ISend() Implements Outlook._AppointmentItem.Send
-            Send()
-        End Sub
-#End Region
     End Class
 
     ''' <summary>
@@ -732,8 +696,8 @@ Namespace OutlookStandIn
             f.Body = Body
             f._html = _html
             f.BodyFormat = BodyFormat
-            For Each a In Attachments.List
-                f.Attachments.List.Add(a)
+            For Each a In AttachmentList.List
+                f.AttachmentList.List.Add(a)
             Next
             Return f
         End Function
@@ -767,51 +731,6 @@ Namespace OutlookStandIn
             End If
         End Sub
 
-#Region "Interface members shared with the other items"
-        Private Property ISubject As String Implements Outlook._MailItem.Subject
-            Get
-                Return Subject
-            End Get
-            Set(ByVal value As String)
-                Subject = value
-            End Set
-        End Property
-        Private Property IBody As String Implements Outlook._MailItem.Body
-            Get
-                Return Body
-            End Get
-            Set(ByVal value As String)
-                Body = value
-            End Set
-        End Property
-        Private ReadOnly Property IRecipients As Outlook.Recipients Implements Outlook._MailItem.Recipients
-            Get
-                Return Recipients
-            End Get
-        End Property
-        Private ReadOnly Property IAttachments As Outlook.Attachments Implements Outlook._MailItem.Attachments
-            Get
-                Return Attachments
-            End Get
-        End Property
-        Private ReadOnly Property IGetInspector As Outlook.Inspector Implements Outlook._MailItem.GetInspector
-            Get
-                Return GetInspector
-            End Get
-        End Property
-        Private Sub IDisplay(Optional ByVal Modal As Object = Nothing) Implements Outlook._MailItem.Display
-            Display(Modal)
-        End Sub
-        Private Sub IClose(ByVal SaveMode As Outlook.OlInspectorClose) Implements Outlook._MailItem.Close
-            Close(SaveMode)
-        End Sub
-        Private Sub ISave() Implements Outlook._MailItem.Save
-            Save()
-        End Sub
-        Private Sub ISend() Implements Outlook._MailItem.Send
-            Send()
-        End Sub
-#End Region
     End Class
 
     ''' <summary>
@@ -869,33 +788,6 @@ Namespace OutlookStandIn
             Next
         End Sub
 
-#Region "Interface members shared with the other items"
-        Private Property ISubject As String Implements Outlook._TaskItem.Subject
-            Get
-                Return Subject
-            End Get
-            Set(ByVal value As String)
-                Subject = value
-            End Set
-        End Property
-        Private Property IBody As String Implements Outlook._TaskItem.Body
-            Get
-                Return Body
-            End Get
-            Set(ByVal value As String)
-                Body = value
-            End Set
-        End Property
-        Private Sub IDisplay(Optional ByVal Modal As Object = Nothing) Implements Outlook._TaskItem.Display
-            Display(Modal)
-        End Sub
-        Private Sub IClose(ByVal SaveMode As Outlook.OlInspectorClose) Implements Outlook._TaskItem.Close
-            Close(SaveMode)
-        End Sub
-        Private Sub ISave() Implements Outlook._TaskItem.Save
-            Save()
-        End Sub
-#End Region
     End Class
 
     Public Class Recipients

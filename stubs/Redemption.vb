@@ -194,7 +194,7 @@ Namespace Redemption
 
         Public ReadOnly Property Recipients As List(Of SafeRecipient)
             Get
-                Return CType(Item, AppointmentItem).Recipients.List.Select(Function(r) New SafeRecipient(r)).ToList()
+                Return CType(Item, AppointmentItem).RecipientList.List.Select(Function(r) New SafeRecipient(r)).ToList()
             End Get
         End Property
     End Class

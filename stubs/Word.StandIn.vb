@@ -1158,14 +1158,15 @@ Namespace WordStandIn
         Public ReadOnly Property Count As Integer Implements Word.Columns.Count
     End Class
 
+    ''' <summary>A table cell or a bookmark: a named piece of the document.</summary>
     Public Class Cell
-        Implements Word.Cell
+        Implements Word.Cell, Word.Bookmark
 
         Friend Sub New(ByVal r As Range)
             Range = r
         End Sub
 
-        Public ReadOnly Property Range As Word.Range Implements Word.Cell.Range
+        Public ReadOnly Property Range As Word.Range Implements Word.Cell.Range, Word.Bookmark.Range
     End Class
 
     Public Class Bookmarks
@@ -1180,20 +1181,10 @@ Namespace WordStandIn
         Public Function Add(ByVal Name As String, Optional ByVal Range As Object = Nothing) As Word.Bookmark Implements Word.Bookmarks.Add
             Dim r = CType(Range, Range)
             _doc.BookmarkList(Name) = New Range(_doc, r.S, r.E)
-            Return New Bookmark(_doc.BookmarkList(Name))
+            Return New Cell(_doc.BookmarkList(Name))
         End Function
 
         Public Property ShowHidden As Boolean Implements Word.Bookmarks.ShowHidden
-    End Class
-
-    Public Class Bookmark
-        Implements Word.Bookmark
-
-        Friend Sub New(ByVal r As Range)
-            Range = r
-        End Sub
-
-        Public ReadOnly Property Range As Word.Range Implements Word.Bookmark.Range
     End Class
 
     Public Class Hyperlinks

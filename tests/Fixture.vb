@@ -113,6 +113,28 @@ body: The figures are attached.
     ''' <summary>The store file of the last start.</summary>
     Public StoreFile As String
 
+    ''' <summary>
+    ''' Clicks a Help button and tells whether the help address was opened. Mono hands the address to
+    ''' the shell, which runs the program found under that name; the one made here stands for the
+    ''' desktop's handler of the address and notes that it ran.
+    ''' </summary>
+    Public Function HelpOpened(ByVal h As Host) As Boolean
+        Dim dir = TempDir()
+        Dim handler = Path.Combine(dir, "http:", "www.agenda-addin.example", "#!help", "cfvi")
+        Dim marker = Path.Combine(dir, "opened")
+        Directory.CreateDirectory(Path.GetDirectoryName(handler))
+        IO.File.WriteAllText(handler, "#!/bin/sh" & vbLf & "touch '" & marker & "'" & vbLf)
+        Process.Start("chmod", "+x """ & handler & """").WaitForExit()
+        Dim old = Environment.CurrentDirectory
+        Environment.CurrentDirectory = dir
+        Try
+            h.Click("Help")
+        Finally
+            Environment.CurrentDirectory = old
+        End Try
+        Return Threading.SpinWait.SpinUntil(Function() IO.File.Exists(marker), 5000)
+    End Function
+
     ''' <summary>The item open in Outlook.</summary>
     Public Function OpenItem() As OutlookStandIn.ItemBase
         Return CType(OutlookStandIn.Store.Current.ActiveInspector.CurrentItem, OutlookStandIn.ItemBase)

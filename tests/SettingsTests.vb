@@ -1,4 +1,3 @@
-Imports System.Threading
 Imports Microsoft.Win32
 
 ''' <summary>Jobs 9 and 16: the Settings toggle and the Settings group of the appointment tab.</summary>
@@ -70,28 +69,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub HelpOpensTheHelpAddress()
         Reset()
-        Dim h = OpenSettings()
-        ' Mono hands the address to the shell, which runs the program found under that name; this
-        ' one stands for the desktop's handler of the address and notes that it was opened.
-        Dim dir = TempDir()
-        Dim handler = Path.Combine(dir, "http:", "www.agenda-addin.example", "#!help", "cfvi")
-        Directory.CreateDirectory(Path.GetDirectoryName(handler))
-        Dim marker = Path.Combine(dir, "opened")
-        IO.File.WriteAllText(handler, "#!/bin/sh" & vbLf & "echo opened > '" & marker & "'" & vbLf)
-        Process.Start("chmod", "+x """ & handler & """").WaitForExit()
-        Dim old = Environment.CurrentDirectory
-        Environment.CurrentDirectory = dir
-        Try
-            h.Click("Help")
-        Finally
-            Environment.CurrentDirectory = old
-        End Try
-        Dim waited = 0
-        While Not IO.File.Exists(marker) AndAlso waited < 5000
-            Thread.Sleep(50)
-            waited += 50
-        End While
-        Assert.True(IO.File.Exists(marker))
+        Assert.True(HelpOpened(OpenSettings()))
     End Sub
 
     <Fact>

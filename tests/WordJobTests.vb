@@ -153,21 +153,7 @@ Public Class WordJobTests
             h.Click("About")
             Assert.Equal({"There weren't any meetings in this window", "About CalmeDor"}, d.Seen)
         End Using
-        ' The help address goes to the desktop, as from Outlook (see SettingsTests).
-        Dim dir = TempDir()
-        Dim handler = Path.Combine(dir, "http:", "www.agenda-addin.example", "#!help", "cfvi")
-        Directory.CreateDirectory(Path.GetDirectoryName(handler))
-        IO.File.WriteAllText(handler, "#!/bin/sh" & vbLf & "touch '" & Path.Combine(dir, "opened") & "'" & vbLf)
-        Process.Start("chmod", "+x """ & handler & """").WaitForExit()
-        Dim old = Environment.CurrentDirectory
-        Environment.CurrentDirectory = dir
-        Try
-            h.Click("Help")
-        Finally
-            Environment.CurrentDirectory = old
-        End Try
-        Threading.SpinWait.SpinUntil(Function() IO.File.Exists(Path.Combine(dir, "opened")), 5000)
-        Assert.True(IO.File.Exists(Path.Combine(dir, "opened")))
+        Assert.True(HelpOpened(h))
     End Sub
 
     <Fact>
