@@ -180,6 +180,12 @@ Public Class Host
         For Each d In WordDocuments()
             sb.AppendLine("== Word document " & d.Name & If(d.Path = "", " (not saved)", " (" & d.FullName & ")"))
             sb.AppendLine(d.Text.TrimEnd())
+            For Each l In d.Links()
+                sb.AppendLine("   [link] " & l.Item1 & " -> " & l.Item2)
+            Next
+            For Each c In d.Controls().Where(Function(x) x.ListEntries.Count > 0)
+                sb.AppendLine("   [pick list " & c.Title & "] " & String.Join(" | ", c.ListEntries))
+            Next
             Dim status = CType(d.Application, WordStandIn.Application).StatusBar
             If status <> "" Then sb.AppendLine("   [status bar] " & status)
         Next

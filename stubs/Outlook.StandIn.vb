@@ -581,12 +581,6 @@ Namespace OutlookStandIn
             _recurCount = n
         End Sub
 
-        Friend ReadOnly Property RecurrenceDays As Integer
-            Get
-                Return _recurDays
-            End Get
-        End Property
-
         Public Overrides Sub Save()
             If OccurrenceOf Is Nothing Then
                 MyBase.Save()

@@ -4,8 +4,8 @@ Public Class AgendaRuleTests
     ''' <summary>Fills the template from a meeting with this body, as Create Agenda does.</summary>
     Private Shared Function Fill(ByVal ParamArray body As String()) As WordStandIn.Document
         Reset()
-        Dim h = StartOutlook(SampleStore() & "[appointment] B1" & vbLf & "subject: Call" & vbLf & "start: 2026-12-17 10:00" & vbLf &
-                             "end: 2026-12-17 11:00" & vbLf & String.Concat(body.Select(Function(b) "body: " & b & vbLf)))
+        Dim h = StartOutlook(SampleStore() & "[appointment] B1" & vbLf & "subject: Call" & vbLf & "start: 2036-12-17 10:00" & vbLf &
+                             "end: 2036-12-17 11:00" & vbLf & String.Concat(body.Select(Function(b) "body: " & b & vbLf)))
         h.Open("B1")
         Dim wapp As Microsoft.Office.Interop.Word.Application = Nothing
         Return CType(AddIn(h).fillTemplate(wapp, Nothing, CType(OpenItem(), Microsoft.Office.Interop.Outlook.AppointmentItem), False, False, True), WordStandIn.Document)

@@ -5,8 +5,8 @@ Public Class AgendaTests
 
     Private Const Kickoff As String = "[appointment] K1
 subject: Kickoff
-start: 2026-12-17 10:00
-end: 2026-12-17 11:30
+start: 2036-12-17 10:00
+end: 2036-12-17 11:30
 location: Room Beta (Online meeting at: https://ahconnect.uc.att.com/x)
 categories: Planning
 timezone: Eastern Standard Time
@@ -24,7 +24,7 @@ body: Join online: https://meet.example.com/kickoff
 "
 
     Private Shared Function AgendaFile() As String
-        Return Path.Combine(AgendaFolder, "Kickoff_17Dec26.docx")
+        Return Path.Combine(AgendaFolder, "Kickoff_17Dec36.docx")
     End Function
 
     Private Shared Function Open(ByRef h As Host) As OutlookStandIn.AppointmentItem
@@ -79,7 +79,7 @@ body: Join online: https://meet.example.com/kickoff
         Dim h = StartOutlook(SampleStore().Replace("subject: Project Kickoff", "subject: Q1/Q2 review"))
         h.Open("A1")
         h.Click("Create Agenda")
-        Assert.True(IO.File.Exists(Path.Combine(AgendaFolder, "Q1_Q2 review_17Dec26.docx")))
+        Assert.True(IO.File.Exists(Path.Combine(AgendaFolder, "Q1_Q2 review_17Dec36.docx")))
         Assert.Equal("", Global.CalmeDor.AddinModule.MakeValidFileName(Nothing))
     End Sub
 
@@ -89,10 +89,10 @@ body: Join online: https://meet.example.com/kickoff
         Open(h)
         h.Click("Email Agenda")
         Dim mail = CType(OpenItem(), OutlookStandIn.MailItem)
-        Assert.Equal("Meeting Agenda: Kickoff - 17 Dec 26", mail.Subject)
+        Assert.Equal("Meeting Agenda: Kickoff - 17 Dec 36", mail.Subject)
         Assert.Equal("Ann Organizer, Bob Jones, Carol White, Design Team", RecipientNames())
         Assert.All(mail.Recipients.Cast(Of Outlook.Recipient)(), Sub(r) Assert.Equal(Outlook.OlMailRecipientType.olTo, CType(r.Type, Outlook.OlMailRecipientType)))
-        Assert.Equal("Kickoff_17Dec26.docx", mail.Attachments.Cast(Of Outlook.Attachment)().Single().FileName)
+        Assert.Equal("Kickoff_17Dec36.docx", mail.Attachments.Cast(Of Outlook.Attachment)().Single().FileName)
         Assert.True(IO.File.Exists(AgendaFile()))
         Assert.StartsWith(vbCrLf & vbCrLf & "Agenda for the kickoff." & vbCrLf & "Toll free: (800) 555-0199", mail.Body)
         Assert.Equal(Outlook.OlBodyFormat.olFormatHTML, mail.BodyFormat)
@@ -115,7 +115,7 @@ body: Join online: https://meet.example.com/kickoff
         Dim appt = Open(h)
         h.Click("Attach Agenda")
         Assert.True(IO.File.Exists(AgendaFile()))
-        Assert.Equal("Kickoff_17Dec26.docx", appt.Attachments.Cast(Of Outlook.Attachment)().Single().FileName)
+        Assert.Equal("Kickoff_17Dec36.docx", appt.Attachments.Cast(Of Outlook.Attachment)().Single().FileName)
         Assert.Same(appt, OpenItem())
     End Sub
 
@@ -126,7 +126,7 @@ body: Join online: https://meet.example.com/kickoff
         h.Click("Create Agenda")
         h.Click("5 Invitees")
         Assert.Contains("Edit Agenda | Email Agenda | Attach Agenda | Delete Agenda |", h.View())
-        Dim file = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\CalmeDor\Kickoff_17Dec26.docx"
+        Dim file = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\CalmeDor\Kickoff_17Dec36.docx"
         Using d As New Dialogs(DialogResult.OK, DialogResult.No, DialogResult.OK, DialogResult.Yes, DialogResult.OK)
             h.Click("Delete Agenda")
             Assert.StartsWith(file & " is in use. Close the document", d.Seen(0))

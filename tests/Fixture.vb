@@ -18,10 +18,10 @@ user: Ann Organizer <ann@example.com>
 [person] Dan Brown <dan@example.com>
 [person] Erin Green <erin@example.com>
 [room] Room Alpha <alpha@example.com>
-busy: 2026-12-17 10:00 to 2026-12-17 11:00
+busy: 2036-12-17 10:00 to 2036-12-17 11:00
 [room] Room Beta <beta@example.com>
 [room] Room Delta <delta@example.com>
-busy: 2026-12-24 09:30 to 2026-12-24 10:15
+busy: 2036-12-24 09:30 to 2036-12-24 10:15
 [list] Design Team <design@example.com>
 member: Dan Brown
 member: Writers
@@ -29,8 +29,8 @@ member: Writers
 member: Erin Green
 [appointment] A1
 subject: Project Kickoff
-start: 2026-12-17 10:00
-end: 2026-12-17 11:00
+start: 2036-12-17 10:00
+end: 2036-12-17 11:00
 location: Room Beta
 categories: Planning
 timezone: Eastern Standard Time
@@ -42,8 +42,8 @@ recipient: Design Team | required | none
 body: Kickoff notes.
 [appointment] A2
 subject: Budget Review
-start: 2026-12-18 14:00
-end: 2026-12-18 15:00
+start: 2036-12-18 14:00
+end: 2036-12-18 15:00
 location: Board room
 meetingstatus: Meeting
 recipient: Ann Organizer | required | organized
@@ -51,8 +51,8 @@ recipient: Bob Jones | required | declined
 recipient: Room Alpha | resource | declined
 [appointment] A3
 subject: Weekly Status
-start: 2026-12-17 10:00
-end: 2026-12-17 11:00
+start: 2036-12-17 10:00
+end: 2036-12-17 11:00
 recurrence: weekly 3
 meetingstatus: Meeting
 recipient: Ann Organizer | required | organized

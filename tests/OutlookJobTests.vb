@@ -21,7 +21,7 @@ Public Class OutlookJobTests
         ' With the agenda file there, Recount Invitees offers Edit and Delete Agenda.
         Dim folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "CalmeDor")
         Directory.CreateDirectory(folder)
-        IO.File.WriteAllText(Path.Combine(folder, "Budget Review_18Dec26.docx"), "")
+        IO.File.WriteAllText(Path.Combine(folder, "Budget Review_18Dec36.docx"), "")
         Using d As New Dialogs(DialogResult.OK)
             h.Click("3 Invitees")
             Assert.Equal(1, d.Seen.Count)
@@ -38,7 +38,7 @@ Public Class OutlookJobTests
         Dim copy = CType(OpenItem(), OutlookStandIn.AppointmentItem)
         Assert.Null(copy.EntryID)
         Assert.Equal("<COPY>Project Kickoff", copy.Subject)
-        Assert.Equal(New Date(2026, 12, 17, 10, 0, 0), copy.Start)
+        Assert.Equal(New Date(2036, 12, 17, 10, 0, 0), copy.Start)
         Assert.Equal(60, copy.Duration)
         Assert.Equal({"Room Beta", "Kickoff notes.", "Planning"}, {copy.Location, copy.Body, copy.Categories})
         Assert.Equal(Outlook.OlMeetingStatus.olMeeting, copy.MeetingStatus)
@@ -108,7 +108,7 @@ end: " & day(30, "10:00") & "
                                                    End Sub))
             h.Click("Find Room")
         End Using
-        Assert.Equal("Room Room Beta / Checking 12/17/2026 10:00:00 to 12/17/2026 11:00:00 / Free, And set as location.", status)
+        Assert.Equal("Room Room Beta / Checking 12/17/2036 10:00:00 to 12/17/2036 11:00:00 / Free, And set as location.", status)
         Assert.Equal("Ann Organizer, Bob Jones, Carol White, Design Team, Room Beta", RecipientNames())
     End Sub
 
@@ -138,15 +138,15 @@ end: " & day(30, "10:00") & "
             h.Click("Find Room/Rooms")
             Assert.StartsWith("There isn't a single room free for each meeting in the series.", d.Seen(0))
             Assert.Equal("Conference room assignments:" & vbCrLf & vbCrLf &
-                         "12/17/2026 10:00:00 : Room Delta" & vbCrLf &
-                         "12/24/2026 10:00:00 : Room Alpha" & vbCrLf &
-                         "12/31/2026 10:00:00 : Room Alpha" & vbCrLf, d.Seen(1))
+                         "12/17/2036 10:00:00 : Room Delta" & vbCrLf &
+                         "12/24/2036 10:00:00 : Room Alpha" & vbCrLf &
+                         "12/31/2036 10:00:00 : Room Alpha" & vbCrLf, d.Seen(1))
         End Using
         ' The series is closed; each occurrence was sent with its room, as a later run sees.
         Assert.Null(OutlookStandIn.Store.Current.ActiveInspector)
         Dim h2 = New Host("outlook", StoreFile)
         Dim series = CType(OutlookStandIn.Store.Current.Find("A3"), OutlookStandIn.AppointmentItem)
-        Dim booked = series.GetRecurrencePattern().GetOccurrence(New Date(2026, 12, 24, 10, 0, 0))
+        Dim booked = series.GetRecurrencePattern().GetOccurrence(New Date(2036, 12, 24, 10, 0, 0))
         Assert.Equal("Room Alpha", booked.Location)
         Assert.Equal(Outlook.OlRecurrenceState.olApptException, booked.RecurrenceState)
     End Sub
@@ -178,12 +178,16 @@ end: " & day(30, "10:00") & "
     Public Sub InviteTeamAddsTheDefaultTeam()
         Reset()
         Settings.people1 = "Core team||Dan Brown; Erin Green; "
+        Settings.people2 = "Pair||Bob Jones; "
         Settings.defaultteam = "1"
         Dim h = StartOutlook()
         h.Open("A1")
         h.Click("Invite Team")
         Assert.Equal("Ann Organizer, Bob Jones, Carol White, Design Team, Dan Brown, Erin Green", RecipientNames())
-        Assert.Contains("Invite Team [Teams: Core team | [empty]", h.View())
+        ' A team button adds its team as well.
+        Assert.Contains("Invite Team [Teams: Core team | Pair | [empty]", h.View())
+        h.Click("Invite Team/Pair")
+        Assert.EndsWith("Dan Brown, Erin Green, Bob Jones", RecipientNames())
     End Sub
 
     <Fact>

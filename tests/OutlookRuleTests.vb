@@ -6,11 +6,11 @@ Public Class OutlookRuleTests
     <Fact>
     Public Sub FreeBusyReadsWholeSlotsAndRoundsTheEndUp()
         Reset()
-        Dim h = StartOutlook(SampleStore() & "[room] Room Kappa <kappa@example.com>" & vbLf & "busy: 2026-12-20 09:00 to 2026-12-20 09:15" & vbLf)
+        Dim h = StartOutlook(SampleStore() & "[room] Room Kappa <kappa@example.com>" & vbLf & "busy: 2036-12-20 09:00 to 2036-12-20 09:15" & vbLf)
         Dim appt = CType(h.OutlookApp.CreateItem(Outlook.OlItemType.olAppointmentItem), Outlook.AppointmentItem)
         Dim kappa = appt.Recipients.Add("Room Kappa")
         kappa.Resolve()
-        Dim at = Function(hh As Integer, mm As Integer) New Date(2026, 12, 20, hh, mm, 0)
+        Dim at = Function(hh As Integer, mm As Integer) New Date(2036, 12, 20, hh, mm, 0)
         Dim unable As Boolean
         Assert.True(AddIn(h).isInviteeFree(kappa, at(9, 15), at(10, 0), unable))
         Assert.True(AddIn(h).isInviteeFree(kappa, at(8, 0), at(9, 0), unable))

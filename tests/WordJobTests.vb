@@ -29,9 +29,9 @@ Public Class WordJobTests
         Dim h = WordOnAgenda()
         h.Click("Email Invitees")
         Dim mail = CType(OpenItem(), OutlookStandIn.MailItem)
-        Assert.Equal("Meeting Agenda: Project Kickoff - 17 Dec 26", mail.Subject)
+        Assert.Equal("Meeting Agenda: Project Kickoff - 17 Dec 36", mail.Subject)
         Assert.Equal("Ann Organizer, Bob Jones, Carol White, Design Team", RecipientNames())
-        Assert.Equal("Project Kickoff_17Dec26.docx", mail.Attachments.Cast(Of Outlook.Attachment)().Single().FileName)
+        Assert.Equal("Project Kickoff_17Dec36.docx", mail.Attachments.Cast(Of Outlook.Attachment)().Single().FileName)
         Assert.StartsWith(vbCrLf & vbCrLf & "MEETING AGENDA" & vbCrLf & "Meeting: Project Kickoff", mail.Body)
         Using d As New Dialogs(DialogResult.OK)
             WordOnPlainDocument().Click("Email Invitees")
@@ -50,7 +50,7 @@ Public Class WordJobTests
         Assert.Equal({Date.Today, Date.Today.AddDays(1)}, {task.StartDate, task.DueDate})
         Assert.True(task.ReminderSet)
         Assert.Equal(Global.CalmeDor.AddinModule.RoundedHour(Date.Now.AddDays(1)), task.ReminderTime)
-        Assert.Equal({agenda, "A1", New Date(2026, 12, 17, 10, 0, 0).ToString()},
+        Assert.Equal({agenda, "A1", New Date(2036, 12, 17, 10, 0, 0).ToString()},
                      {"MFMinutes", "MFAppointmentEntryID", "MFAppointmentStart"}.Select(Function(p) CStr(task.UserProperties(p).Value)))
         ' In Outlook the task's tab opens the minutes and the meeting.
         Dim ol = New Host("outlook", StoreFile)
@@ -65,7 +65,7 @@ Public Class WordJobTests
     <Fact>
     Public Sub OpenMeetingFromATaskOpensTheStoredOccurrence()
         Reset()
-        Dim second = New Date(2026, 12, 24, 10, 0, 0)
+        Dim second = New Date(2036, 12, 24, 10, 0, 0)
         Dim h = StartOutlook(SampleStore() & "[task] T1" & vbLf & "subject: Follow up" & vbLf & "property: MFAppointmentEntryID = A3" & vbLf &
                              "property: MFAppointmentStart = " & second.ToString() & vbLf & "[task] T2" & vbLf & "subject: Older" & vbLf & "property: MFAppointmentEntryID = A3" & vbLf)
         h.Open("T1")
@@ -129,7 +129,7 @@ Public Class WordJobTests
         Dim h = WordOnAgenda()
         Dim file = h.WordApp.ActiveDocument.FullName
         Dim recent = Function() h.WordApp.RecentFiles.Cast(Of Microsoft.Office.Interop.Word.RecentFile)().Select(Function(r) r.Name).ToList()
-        Assert.Contains("Project Kickoff_17Dec26.docx", recent())
+        Assert.Contains("Project Kickoff_17Dec36.docx", recent())
         Using d As New Dialogs(DialogResult.Cancel, DialogResult.OK)
             h.Click("Delete Document")
             Assert.True(IO.File.Exists(file))
@@ -137,7 +137,7 @@ Public Class WordJobTests
             Assert.Equal("Delete " & file & " ?", d.Seen(1))
         End Using
         Assert.False(IO.File.Exists(file))
-        Assert.DoesNotContain("Project Kickoff_17Dec26.docx", recent())
+        Assert.DoesNotContain("Project Kickoff_17Dec36.docx", recent())
         Assert.Empty(h.WordDocuments())
     End Sub
 
