@@ -164,7 +164,6 @@ Namespace Microsoft.Office.Interop.Outlook
 
     Public Interface Selection
         Inherits IEnumerable
-        ReadOnly Property Count As Integer
     End Interface
 
     ''' <summary>The members every item interface of the interop assembly declares again.</summary>
@@ -192,8 +191,8 @@ Namespace Microsoft.Office.Interop.Outlook
         Property Duration As Integer
         Property StartInStartTimeZone As Date
         Property StartTimeZone As TimeZone
-        Property OptionalAttendees As String
-        Property RequiredAttendees As String
+        ReadOnly Property OptionalAttendees As String
+        ReadOnly Property RequiredAttendees As String
         ReadOnly Property SendUsingAccount As Account
         ReadOnly Property RecurrenceState As OlRecurrenceState
         Property MeetingStatus As OlMeetingStatus
@@ -248,7 +247,6 @@ Namespace Microsoft.Office.Interop.Outlook
         ReadOnly Property DisplayType As OlDisplayType
         ReadOnly Property AddressEntry As AddressEntry
         ReadOnly Property MeetingResponseStatus As OlResponseStatus
-        ReadOnly Property Resolved As Boolean
         Function Resolve() As Boolean
         Sub Delete()
         Function FreeBusy(ByVal Start As Date, ByVal MinPerChar As Integer, Optional ByVal CompleteFormat As Object = Nothing) As String
@@ -264,7 +262,6 @@ Namespace Microsoft.Office.Interop.Outlook
 
     Public Interface AddressEntries
         Inherits IEnumerable
-        ReadOnly Property Count As Integer
     End Interface
 
     Public Interface Attachments

@@ -199,12 +199,6 @@ Namespace OutlookStandIn
     Public Class Selection
         Implements Outlook.Selection
 
-        Public ReadOnly Property Count As Integer Implements Outlook.Selection.Count
-            Get
-                Return 0
-            End Get
-        End Property
-
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return New List(Of Object)().GetEnumerator()
         End Function
@@ -350,19 +344,21 @@ Namespace OutlookStandIn
 
         Private Sub Revert()
             Reset()
-            For Each line In _saved.Skip(1)
-                Dim colon = line.IndexOf(":"c)
-                Read(line.Substring(0, colon), line.Substring(colon + 1).Trim())
-            Next
+            Replay(_saved, Me)
         End Sub
 
         ''' <summary>Copies this item's fields into another item.</summary>
         Friend Sub CopyTo(ByVal other As ItemBase)
             Dim l As New List(Of String)
             Write(l)
-            For Each line In l.Skip(1)
+            Replay(l, other)
+        End Sub
+
+        ''' <summary>Reads an item's written lines, after its section line, into target.</summary>
+        Private Shared Sub Replay(ByVal lines As List(Of String), ByVal target As ItemBase)
+            For Each line In lines.Skip(1)
                 Dim colon = line.IndexOf(":"c)
-                other.Read(line.Substring(0, colon), line.Substring(colon + 1).Trim())
+                target.Read(line.Substring(0, colon), line.Substring(colon + 1).Trim())
             Next
         End Sub
 
@@ -491,34 +487,17 @@ Namespace OutlookStandIn
             End Get
         End Property
 
-        Public Property OptionalAttendees As String Implements Outlook._AppointmentItem.OptionalAttendees
+        Public ReadOnly Property OptionalAttendees As String Implements Outlook._AppointmentItem.OptionalAttendees
             Get
                 Return AttendeeNames(Outlook.OlMeetingRecipientType.olOptional)
             End Get
-            Set(ByVal value As String)
-                SetAttendees(value, Outlook.OlMeetingRecipientType.olOptional)
-            End Set
         End Property
 
-        Public Property RequiredAttendees As String Implements Outlook._AppointmentItem.RequiredAttendees
+        Public ReadOnly Property RequiredAttendees As String Implements Outlook._AppointmentItem.RequiredAttendees
             Get
                 Return AttendeeNames(Outlook.OlMeetingRecipientType.olRequired)
             End Get
-            Set(ByVal value As String)
-                SetAttendees(value, Outlook.OlMeetingRecipientType.olRequired)
-            End Set
         End Property
-
-        Private Sub SetAttendees(ByVal names As String, ByVal type As Outlook.OlMeetingRecipientType)
-            For Each r In RecipientList.List.Where(Function(x) x.Type = type).ToList()
-                r.Delete()
-            Next
-            For Each n In Split(names, ";").Select(Function(x) x.Trim()).Where(Function(x) x <> "")
-                Dim r = Recipients.Add(n)
-                r.Type = type
-                r.Resolve()
-            Next
-        End Sub
 
         Public ReadOnly Property SendUsingAccount As Outlook.Account Implements Outlook._AppointmentItem.SendUsingAccount
             Get
@@ -874,7 +853,7 @@ Namespace OutlookStandIn
         Public Property Type As Integer Implements Outlook.Recipient.Type
         Public Property MeetingResponseStatus As Outlook.OlResponseStatus Implements Outlook.Recipient.MeetingResponseStatus
 
-        Public ReadOnly Property Resolved As Boolean Implements Outlook.Recipient.Resolved
+        Public ReadOnly Property Resolved As Boolean
             Get
                 Return _entry IsNot Nothing
             End Get
@@ -1016,12 +995,6 @@ Namespace OutlookStandIn
         Friend Sub New(ByVal list As List(Of AddressEntry))
             _list = list
         End Sub
-
-        Public ReadOnly Property Count As Integer Implements Outlook.AddressEntries.Count
-            Get
-                Return _list.Count
-            End Get
-        End Property
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _list.GetEnumerator()
