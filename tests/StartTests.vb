@@ -1,3 +1,4 @@
+Imports System.Configuration
 Imports Microsoft.Win32
 
 ''' <summary>Job 1: the add-in starting in Outlook.</summary>
@@ -15,6 +16,23 @@ Public Class StartTests
         Using d As New Dialogs()
             StartOutlook()
             Assert.Empty(d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ANewUserKeepsTheDefaultSettingsAfterTheFirstStart()
+        Reset()
+        IO.File.Delete(ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.PerUserRoamingAndLocal).FilePath)
+        Settings.Reload()
+        StartOutlook()
+        ' The next start reads what the first one saved.
+        Settings.Reload()
+        Dim h = StartOutlook()
+        h.Open("A1")
+        Using d As New Dialogs(DialogResult.OK)
+            h.Click("Invite Team")
+            h.Click("Find Room")
+            Assert.StartsWith("Before you can use this feature you must first save", d.Seen.Single())
         End Using
     End Sub
 
