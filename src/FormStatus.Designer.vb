@@ -67,8 +67,6 @@ Partial Public Class FormStatus
         '
         'ButtonClose
         '
-        ' Mono ends a ShowDialog that follows Show and Hide only through the dialog result, not Close.
-        Me.ButtonClose.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.ButtonClose.Location = New System.Drawing.Point(319, 190)
         Me.ButtonClose.Name = "ButtonClose"
         Me.ButtonClose.Size = New System.Drawing.Size(75, 40)

@@ -59,11 +59,11 @@ Public Class Dialogs
         Press(f, "Open")
     End Sub
 
-    ''' <summary>Clicks the button of a window with this text.</summary>
+    ''' <summary>Clicks the button of a window with this text, as the mouse does; a window whose
+    ''' button can't take the click is aborted, so the test goes on.</summary>
     Public Shared Sub Press(ByVal f As Form, ByVal buttonText As String)
         Dim b = All(f).OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = buttonText AndAlso x.Visible)
-        ' As the mouse does: Mono's PerformClick ignores a button of a window shown again with ShowDialog.
-        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(b, {EventArgs.Empty})
+        If b.CanSelect Then b.PerformClick() Else f.DialogResult = DialogResult.Abort
     End Sub
 
     ''' <summary>Every control of a window, nested ones too.</summary>

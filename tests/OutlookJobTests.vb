@@ -101,13 +101,17 @@ end: " & day(30, "10:00") & "
         Dim h = StartOutlook()
         h.Open("A1")
         Dim status As String = Nothing
+        Dim window As Form = Nothing
         Using d As New Dialogs(New Action(Of Form)(Sub(f)
                                                        Dim st = CType(f, Global.CalmeDor.FormStatus)
                                                        status = st.LabelRoom.Text & " / " & st.LabelDateCheck.Text & " / " & st.LabelBusyStatus.Text
+                                                       window = f
                                                        Dialogs.Press(f, "Close")
                                                    End Sub))
             h.Click("Find Room")
         End Using
+        ' Closed by its Close button, not aborted.
+        Assert.Equal(DialogResult.Cancel, window.DialogResult)
         Assert.Equal("Room Room Beta / Checking 12/17/2036 10:00:00 to 12/17/2036 11:00:00 / Free, And set as location.", status)
         Assert.Equal("Ann Organizer, Bob Jones, Carol White, Design Team, Room Beta", RecipientNames())
     End Sub
