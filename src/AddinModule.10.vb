@@ -369,6 +369,7 @@ Partial Public Class AddinModule
           'make the document
           Dim bApplyTemplate As Boolean = False
           Dim makeNewApp As Boolean
+          copyRTFBody(apptItem) ' the fill pastes the body from the clipboard
           objWord = fillTemplate(objWordApp, objWord, apptItem, bApplyTemplate, makeNewApp, False)
 
           If Not objWord Is Nothing Then

@@ -463,13 +463,20 @@ Namespace OutlookStandIn
             End Set
         End Property
 
+        ''' <summary>The start in the item's own time zone (its Windows zone id), as in Outlook.</summary>
         Public Property StartInStartTimeZone As Date Implements Outlook._AppointmentItem.StartInStartTimeZone
             Get
-                Return _start
+                Return TimeZoneInfo.ConvertTime(_start, TimeZoneInfo.Local, Zone)
             End Get
             Set(ByVal value As Date)
-                Start = value
+                Start = TimeZoneInfo.ConvertTime(value, Zone, TimeZoneInfo.Local)
             End Set
+        End Property
+
+        Private ReadOnly Property Zone As TimeZoneInfo
+            Get
+                Return If(_timeZone = TimeZoneInfo.Local.StandardName, TimeZoneInfo.Local, TimeZoneInfo.FindSystemTimeZoneById(_timeZone))
+            End Get
         End Property
 
         Public Property StartTimeZone As Outlook.TimeZone Implements Outlook._AppointmentItem.StartTimeZone

@@ -47,6 +47,7 @@ body: Join online: https://meet.example.com/kickoff
         For Each line In {"Meeting: Kickoff",
                           "When: " & Format(appt.Start, "ddd") & " " & Format(appt.Start, "d MMM") & " ",
                           " EST (90 minutes)",
+                          ", starting " & TimeZoneInfo.ConvertTimeBySystemTimeZoneId(appt.Start, "Eastern Standard Time").ToString() & " in its time zone",
                           "Eastern " & zone("Eastern", appt.Start) & "-" & zone("Eastern", appt.End) & ", Central " & zone("Central", appt.Start) & "-",
                           "Pacific " & zone("Pacific", appt.Start) & "-" & zone("Pacific", appt.End) & vbCrLf,
                           "Location: Room Beta " & vbCrLf, "Organizer: Ann Organizer", "Categories: Planning",
@@ -113,8 +114,14 @@ body: Join online: https://meet.example.com/kickoff
     Public Sub AttachAgendaAttachesTheAgendaToTheAppointment()
         Dim h As Host = Nothing
         Dim appt = Open(h)
+        ' Email Agenda on another meeting first leaves that meeting's body on the clipboard.
+        h.Open("A1")
+        h.Click("Email Agenda")
+        h.Open("K1")
         h.Click("Attach Agenda")
-        Assert.True(IO.File.Exists(AgendaFile()))
+        Dim saved = IO.File.ReadAllText(AgendaFile())
+        Assert.Contains("Agenda for the kickoff.", saved)
+        Assert.DoesNotContain("Kickoff notes.", saved)
         Assert.Equal("Kickoff_17Dec36.docx", appt.Attachments.Cast(Of Outlook.Attachment)().Single().FileName)
         Assert.Same(appt, OpenItem())
     End Sub
