@@ -14,7 +14,7 @@ Partial Public Class AddinModule
 
     Private Sub sortByDueDateUtil()
 
-        WordApp.ScreenUpdating = True
+        WordApp.ScreenUpdating = False
         Dim l_ccDueDate As Word.ContentControl = Nothing
 
         Try
@@ -64,8 +64,7 @@ Partial Public Class AddinModule
 
             'find the due date column
             l_ccAssignee = getControl(WordApp.ActiveDocument, "MTG_DUEDATE")
-            ' When no due-date control exists, this throws and the empty Catch ends the sort with
-            ' no status bar message.
+            If l_ccAssignee Is Nothing Then WordApp.StatusBar = "CalmeDor - sort error - unable to find the due date column" : Exit Try
             l_ccAssignee.Range.Select()
             WordApp.Selection.MoveLeft(Word.WdUnits.wdCharacter, 1)
             otablecol = WordApp.Selection.Information(Word.WdInformation.wdStartOfRangeColumnNumber)
@@ -342,6 +341,8 @@ Partial Public Class AddinModule
 
     Private Sub findAddressUtil(searchString As String, Optional deletePerson As Boolean = False)
         Dim result As String = ""
+        ' A cancelled InputBox gives an empty search string, which would match every invitee.
+        If searchString = "" Then Exit Sub
 
         Dim sortedAddressees As New Collections.SortedList
 
@@ -352,8 +353,6 @@ Partial Public Class AddinModule
         Dim key As Object
         Dim l_names As Object = foundNames.Keys
         For Each key In l_names
-            ' An empty search string, which is what a cancelled InputBox gives, makes InStr return
-            ' 1, so every invitee is listed as a match.
             If InStr(1, LCase(key), searchString, CompareMethod.Text) <> 0 Then
                 ' In delete mode no summary is built or shown here.
                 If Not deletePerson Then
@@ -381,7 +380,8 @@ Partial Public Class AddinModule
         Dim retval As New Collections.Hashtable()
 
         Try
-            For Each recipient In a_recipients
+            ' The recipients are walked from a copy, so a deletion does not shift the ones still to come.
+            For Each recipient In a_recipients.Cast(Of Outlook.Recipient)().ToList()
                 With recipient
                     Try
                         'check if this is a group.  5 is a distribution group.  1 is it is an exchange distribution group
@@ -480,9 +480,8 @@ Partial Public Class AddinModule
 
 
         invitees(l_key) = val
-        ' This call is late-bound through CObj, so the member is resolved at run time on the
-        ' object that was passed.
-        recipDetail(l_key) = CObj(recip).MeetingResponseStatus
+        ' An address entry has no meeting response of its own.
+        recipDetail(l_key) = Outlook.OlResponseStatus.olResponseNone
     End Sub
 
 

@@ -99,7 +99,8 @@ Partial Public Class AddinModule
       If Not IsNothing(appt) Then
         Dim orgName = appt.Organizer.ToString()
 
-        For Each rcpt In appt.Recipients
+        ' The recipients are walked from a copy, so the moved ones are neither skipped nor met again.
+        For Each rcpt In appt.Recipients.Cast(Of Outlook.Recipient)().ToList()
           If Not (rcpt.DisplayType = Outlook.OlDisplayType.olPrivateDistList) And Not (rcpt.DisplayType = Outlook.OlDisplayType.olDistList) Then
             If rcpt.Type = Outlook.OlMeetingRecipientType.olOptional Then
               ' The name is read before Delete, because the recipient cannot be used afterwards.
@@ -301,6 +302,8 @@ Partial Public Class AddinModule
             Exit For
           End If
         Next
+        ' A loop that ends without a match leaves the last document in doc.
+        If doc IsNot Nothing AndAlso doc.FullName <> agendafilename Then doc = Nothing
 
       End If
     Catch ex As Exception
@@ -538,6 +541,7 @@ Partial Public Class AddinModule
           status.ButtonClose.Enabled = True
           status.ShowDialog()
         End If
+        status.Dispose()
         ' Making it a meeting lets the added rooms and people be sent invitations.
         Appt.MeetingStatus = Outlook.OlMeetingStatus.olMeeting
       End If

@@ -39,7 +39,7 @@ Partial Public Class AddinModule
 			' Mid is 1-based, so slot N of the day is at position N + 1. For example, 9:30 gives 9
 			' * 4 + 1 + 30 / 15 = 39.
 			StartUnit = StartDate.Hour * units + 1
-			StartUnit = StartUnit + StartDate.Minute / unit
+			StartUnit = StartUnit + StartDate.Minute \ unit
 			EndUnit = EndDate.Hour * units + 1
 			' The end is rounded up to the next slot boundary so a partly covered slot still
 			' counts. For example, 10:20 gives 10 * 4 + 1 + 2 = 43, and 9:30 to 10:20 checks 43 -
@@ -66,6 +66,7 @@ Partial Public Class AddinModule
 	Handles AdxRibbonButtonEdit.OnClick
 		Dim dlg As New FormDistributionGroup(getRecipients(), True)
 		dlg.ShowDialog()
+		dlg.Dispose()
 		initInviteeDropdown()
 	End Sub
 
@@ -94,6 +95,7 @@ Partial Public Class AddinModule
 					' control uses 5 as the threshold.
 					dialog = New FormDistributionGroup(getRecipients(), id > 4)
 					dialog.ShowDialog()
+					dialog.Dispose()
 					initInviteeDropdown()
 				End If
 			Else
@@ -129,6 +131,7 @@ Partial Public Class AddinModule
 					Dim dialog As FormDistributionGroup
 					dialog = New FormDistributionGroup(getRecipients(), id > 5)
 					dialog.ShowDialog()
+					dialog.Dispose()
 					initInviteeDropdown()
 				End If
 			Else
@@ -178,6 +181,7 @@ Partial Public Class AddinModule
 				isOK = True
 				foundRoom = a_roomsToCheck(i)
 				dialog.LabelRoom.Text = "Room: " & foundRoom
+				release(oRecipient)
 				oRecipient = Appt.Recipients.Add(foundRoom)
 				If isResource Then
 					oRecipient.Type = OlMeetingRecipientType.olResource
@@ -186,6 +190,7 @@ Partial Public Class AddinModule
 				oRecipient.Resolve()
 
 				For occurences As Integer = 1 To numberofoccurences
+					release(oOutRef)
 					oOutRef = oPattern.GetOccurence(occurences)
 
 					dialog.LabelDateCheck.Text = "Checking: " & FormatDateTime(oOutRef.Start, vbShortDate) &
@@ -320,6 +325,7 @@ Partial Public Class AddinModule
 
 				Catch ex As System.Exception
 					MsgBox("Error trying to obtain occurence " & occurences & " of " & oPattern.Occurrences)
+					Continue For
 				End Try
 
 				' Each occurrence starts as unavailable and is overwritten only when a room is
@@ -363,10 +369,12 @@ Partial Public Class AddinModule
 									' stay in the current run only while the same room is free.
 									If originalRoomname = oRecipient.Name Or occurences = 1 Then
 										If Not lastAppt Is Nothing Then
+											originalNumberMeetings += 1
 											Exit For
 										Else
 											'Save latest appointment date
 											lastAppt = oInstances
+											originalRoomname = oRecipient.Name
 											originalNumberMeetings += 1
 											Exit For
 										End If

@@ -93,9 +93,11 @@ Partial Public Class AddinModule
             For oRDOInstance = 1 To oRDOPattern.Occurrences
 
                 Try
+                    release(oRDOAppointmentInstance)
                     oRDOAppointmentInstance = oRDOPattern.GetOccurence(oRDOInstance)
                 Catch z As Exception
                     MsgBox("Error trying to obtain occurence " & oRDOInstance & " of " & oRDOPattern.Occurrences)
+                    Continue For
                 End Try
 
                 ' The failure text is written first, so it stays when no room is free or the room
@@ -105,6 +107,7 @@ Partial Public Class AddinModule
 
                 Try
 
+                    release(oInstances)
                     oInstances = getMeetingOccurrence(outlookAppointment, String.Format(oRDOAppointmentInstance.Start, "mm/dd/yy"))
 
                     If oInstances Is Nothing Then
@@ -137,6 +140,7 @@ Partial Public Class AddinModule
 
                                 ' The room is added as a recipient so its free/busy can be checked
                                 ' against this occurrence.
+                                release(outlookRecipient)
                                 outlookRecipient = oInstances.Recipients.Add(a_roomsToCheck(i))
 
                                 outlookRecipient.Resolve()
@@ -211,7 +215,7 @@ Partial Public Class AddinModule
         Finally
 
 
-            ' Only the last occurrence, instance and recipient from the loop are still held here.
+            ' The earlier occurrences, instances and recipients were released in the loop.
             release(oInstances)
             release(oRDOAppointmentInstance)
             release(outlookRecipient)
@@ -290,6 +294,7 @@ Partial Public Class AddinModule
         Dim setPeopleForm As New FormDistributionGroup(getRecipients(), False)
 
         setPeopleForm.ShowDialog()
+        setPeopleForm.Dispose()
 
         initInviteeDropdown()
 
@@ -301,8 +306,7 @@ Partial Public Class AddinModule
         Try
 
 
-            ' The text "empty" means no default room group is saved. A value that is not numeric
-            ' makes CInt throw, and the empty Catch ends the click with no message.
+            ' The text "empty" means no default room group is saved.
             If My.Settings.defaultroomgroup <> "empty" Then
                 ' Location checking is switched off only while the group is applied; the Finally
                 ' turns it back on even after an error.
@@ -323,7 +327,7 @@ Partial Public Class AddinModule
 
             End If
         Catch z As Exception
-
+            MsgBox(z.Message)
         Finally
             Authenticate.CHECKLOCATION = True
         End Try
@@ -506,7 +510,7 @@ Partial Public Class AddinModule
 
     ''' <summary>
     ''' Opens the minutes document linked to the task in the active inspector. Having no inspector,
-    ''' or an item without MFMinutes, ends in the empty Catch with no message.
+    ''' or an item without MFMinutes, ends in the Catch with its message.
     ''' </summary>
     Private Sub AdxRibbonButtonOpenNotes_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonOpenNotes.OnClick
 
@@ -569,6 +573,7 @@ Partial Public Class AddinModule
             End If
 
         Catch z As Exception
+            MsgBox(z.Message)
         Finally
             release(oTask)
             release(wdDoc)

@@ -27,7 +27,7 @@ Public Class FormDistributionGroup
             Try
                 defaultID = My.Settings.defaultroomgroup
             Catch ex As Exception
-                defaultID = 5
+                defaultID = 6
             End Try
         Else
             startIndex = 0
@@ -98,9 +98,8 @@ Public Class FormDistributionGroup
 
         Dim oldGroupName As String = dg.groupName
         Dim newGroupName As String = InputBox("Save Group As: ", "Save Group Name", dg.groupName)
-        ' InputBox also returns an empty string on Cancel, so cancelling stores the placeholder
-        ' name.
-        If newGroupName = "" Then newGroupName = "[click to set]"
+        ' InputBox returns an empty string on Cancel, which leaves the group as it is.
+        If newGroupName = "" Then Exit Sub
         dg.renameGroup(dg.id, newGroupName)
         populateListbox()
         MsgBox(oldGroupName & " renamed to '" & newGroupName & "'", , "Group Renamed")
@@ -111,7 +110,7 @@ Public Class FormDistributionGroup
         dg = New DistributionGroup(getDG)
 
         Dim newGroupName As String = InputBox("Save Group As: ", "Save Group Name", dg.groupName)
-        If newGroupName = "" Then newGroupName = "[click to set]"
+        If newGroupName = "" Then Exit Sub
         dg.saveGroup(dg.id, newGroupName, recipients)
         ' This reads dg, so it must run before dg is set to Nothing.
         setDefaultLabel()
@@ -160,6 +159,7 @@ Public Class FormDistributionGroup
         ' Empty text is treated as a cancel, so the group keeps its current invitees.
         If newInvitees = "" Then
             MsgBox("Change cancelled")
+            TextBoxCurrentInvitees.Text = current
         ElseIf MsgBox("Change invitees from: " & vbNewLine & vbTab & current & vbNewLine & vbNewLine & "to" & vbNewLine & vbTab & newInvitees, MsgBoxStyle.YesNo, "CalmeDor - Confirm Change") = MsgBoxResult.Yes Then
             Try
                 dg.groupValue = newInvitees
@@ -228,6 +228,7 @@ Public Class FormDistributionGroup
         End If
         ' Without Save, the new default would not be kept for the next session.
         My.Settings.Save()
+        defaultID = dg.id
         LabelDefaultValue.Text = scratch
         MsgBox(scratch & " set as default " & dg.resourcetype)
         dg = Nothing

@@ -806,9 +806,13 @@ Namespace OutlookStandIn
             End Get
         End Property
 
-        ''' <summary>Enumerates a copy, so a recipient can be deleted while walking the list.</summary>
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return List.ToList().GetEnumerator()
+        ''' <summary>Walks the list by position, as Outlook does: a recipient deleted or added on the way shifts the rest.</summary>
+        Public Iterator Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Dim i = 0
+            While i < List.Count
+                Yield List(i)
+                i += 1
+            End While
         End Function
 
         Friend Sub Clear()
@@ -942,13 +946,6 @@ Namespace OutlookStandIn
         Public ReadOnly Property Type As Outlook.OlAddressEntryUserType Implements Outlook.AddressEntry.Type
             Get
                 Return If(_kind = "list", Outlook.OlAddressEntryUserType.olExchangeDistributionListAddressEntry, Outlook.OlAddressEntryUserType.olExchangeUserAddressEntry)
-            End Get
-        End Property
-
-        ''' <summary>An address book entry has no meeting response of its own.</summary>
-        Public ReadOnly Property MeetingResponseStatus As Outlook.OlResponseStatus
-            Get
-                Return Outlook.OlResponseStatus.olResponseNone
             End Get
         End Property
 

@@ -212,13 +212,18 @@ end: " & day(30, "10:00") & "
                                            Dialogs.Press(f, "Edit")
                                            Dialogs.Press(f, "Cancel")
                                            sel(f, 0) : Dialogs.Press(f, "Clear")
+                                           ' Cancel in the name prompt leaves the group as it is.
+                                           sel(f, 1) : Dialogs.Press(f, "Rename")
+                                           sel(f, 1) : Dialogs.Press(f, "Store")
                                            Dialogs.Press(f, "Close")
                                        End Sub)
         Using d As New Dialogs(edit, "Alpha", DialogResult.OK, "Core", DialogResult.OK, "Core team", DialogResult.OK,
-                               DialogResult.OK, DialogResult.Yes, DialogResult.Yes, DialogResult.OK, DialogResult.OK, DialogResult.OK)
+                               DialogResult.OK, DialogResult.Yes, DialogResult.Yes, DialogResult.OK, DialogResult.OK, DialogResult.OK,
+                               DialogResult.Cancel, DialogResult.Cancel)
             h.Click("Invite Team/Edit")
             Assert.Equal({"Core renamed to 'Core team'", "Core team set as default Team", "Edits cancelled", "Alpha cleared"},
                          {d.Seen(6), d.Seen(7), d.Seen(10), d.Seen(12)})
+            Assert.Equal(15, d.Seen.Count)
         End Using
         Assert.Equal("Core team||Dan Brown; Erin Green", Settings.people2)
         Assert.Equal("[empty]||", Settings.people1)
@@ -254,7 +259,12 @@ end: " & day(30, "10:00") & "
             h.Click("Remove Invitee")
             Assert.Equal({"Delete Bob Jones?", "Bob Jones deleted", "Delete Carol White?", "Carol White NOT deleted"}, {d.Seen(1), d.Seen(2), d.Seen(4), d.Seen(5)})
         End Using
-        Assert.Equal("Ann Organizer, Carol White, Design Team", RecipientNames())
+        ' The match right after a deleted recipient is asked about too.
+        Using d As New Dialogs("r", DialogResult.Yes, DialogResult.OK, DialogResult.No, DialogResult.OK)
+            h.Click("Remove Invitee")
+            Assert.Equal({"Delete Ann Organizer?", "Ann Organizer deleted", "Delete Carol White?"}, d.Seen.Skip(1).Take(3))
+        End Using
+        Assert.Equal("Carol White, Design Team", RecipientNames())
     End Sub
 
     <Fact>
@@ -262,8 +272,10 @@ end: " & day(30, "10:00") & "
         Reset()
         Dim h = StartOutlook()
         h.Open("A1")
+        OpenItem().Recipients(2).Type = Outlook.OlMeetingRecipientType.olOptional
         h.Click("Sort Invitees")
-        Assert.Equal("Ann Organizer, Bob Jones, Design Team, Carol White", RecipientNames())
+        Assert.Equal("Ann Organizer, Design Team, Bob Jones, Carol White", RecipientNames())
+        Assert.Equal(Outlook.OlMeetingRecipientType.olOptional, OpenItem().Recipients(3).Type)
         Assert.Equal(Outlook.OlMeetingRecipientType.olOptional, OpenItem().Recipients(4).Type)
     End Sub
 
