@@ -91,15 +91,15 @@ Partial Public Class AddinModule
 						   "   1) Then selecting the preset" & vbCrLf &
 						   "   2) clicking the 'Store' button")
 					Dim dialog As FormDistributionGroup
-					' Ids above 4 pass True here and to groupInvite. The overload that takes a
-					' control uses 5 as the threshold.
-					dialog = New FormDistributionGroup(getRecipients(), id > 4)
+					' Ids above 5 are rooms, here and in groupInvite, as in the overload that takes a
+					' control.
+					dialog = New FormDistributionGroup(getRecipients(), id > 5)
 					dialog.ShowDialog()
 					dialog.Dispose()
 					initInviteeDropdown()
 				End If
 			Else
-				groupInvite(group, id > 4)
+				groupInvite(group, id > 5)
 			End If
 		Catch ex As System.Exception
 			setpeople = False

@@ -192,6 +192,14 @@ end: " & day(30, "10:00") & "
         Assert.Contains("Invite Team [Teams: Core team | Pair | [empty]", h.View())
         h.Click("Invite Team/Pair")
         Assert.EndsWith("Dan Brown, Erin Green, Bob Jones", RecipientNames())
+        ' The fifth team is a team as well, added without a free/busy check.
+        Settings.people5 = "Last||Carol White; Dan Brown; "
+        Settings.defaultteam = "5"
+        Using d As New Dialogs()
+            h.Click("Invite Team")
+            Assert.Empty(d.Seen)
+        End Using
+        Assert.EndsWith("Bob Jones, Carol White, Dan Brown", RecipientNames())
     End Sub
 
     <Fact>
