@@ -112,9 +112,10 @@ Public Class Host
         End Get
     End Property
 
-    ''' <summary>Sends the open item; False when the add-in cancelled the send.</summary>
-    Public Function Send() As Boolean
-        Dim item = OpenItem
+    ''' <summary>Sends the open item, or the item with that entry ID as if sent from another window
+    ''' (an inline reply); False when the add-in cancelled the send.</summary>
+    Public Function Send(Optional ByVal id As String = "") As Boolean
+        Dim item = If(id = "", OpenItem, OutlookStandIn.Store.Current.Find(id))
         item.Send()
         Return item.Sent
     End Function

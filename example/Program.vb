@@ -1,6 +1,6 @@
 ' The start: loads the add-in into the stand-in Outlook or Word and takes a user's commands.
 '   CalmeDorStart.exe outlook STORE          CalmeDorStart.exe word STORE [DOCUMENT]
-' Commands: open ID-or-DOCUMENT | click CAPTION (Parent/Caption, Caption#n) | send | save | close |
+' Commands: open ID-or-DOCUMENT | click CAPTION (Parent/Caption, Caption#n) | send [ID] | save | close |
 '           select TEXT | type TEXT | show | quit
 ' As Office does while it waits for the user, the window thread runs a message loop, so the add-in's
 ' windows answer between commands: the terminal is read on another thread and each command runs
@@ -57,7 +57,7 @@ Module Program
                 Case "quit", "exit" : Return False
                 Case "open" : _host.Open(arg)
                 Case "click" : _host.Click(arg)
-                Case "send" : If Not _host.Send() Then Console.WriteLine("The send was cancelled.")
+                Case "send" : If Not _host.Send(arg) Then Console.WriteLine("The send was cancelled.")
                 Case "save" : _host.Save()
                 Case "close" : _host.Close()
                 Case "select" : _host.SelectText(arg)
