@@ -27,9 +27,9 @@ Partial Public Class AddinModule
         Dim msgtext As String
         Dim deptfound As Boolean
         Try
-            ' The message comes from the active inspector window. If that fails, the Catch below
-            ' lets the mail send without a warning.
-            msg = OutlookApp.ActiveInspector.CurrentItem
+            ' The message is the item being sent, which need not be the active inspector's item
+            ' (an inline reply, or a send while another window has the focus).
+            msg = e.Item
             msgtext = replytext(msg)
 
             If DEBUG Then
@@ -91,11 +91,8 @@ Partial Public Class AddinModule
         Catch ex As Exception
             ' Any failure lets the send proceed with no prompt.
             Exit Sub
-        Finally
-            ' This runs on both the success and the failure path, so msg is always passed to
-            ' release.
-            release(msg)
         End Try
+        ' msg is the event's own item, not one fetched here, so it is not released.
 
     End Sub
 

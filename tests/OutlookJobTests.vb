@@ -272,10 +272,15 @@ end: " & day(30, "10:00") & "
         Reset()
         Dim h = StartOutlook(SampleStore("14.0.7015"))
         h.Open("M2")
-        Using d As New Dialogs(DialogResult.No)
+        Using d As New Dialogs(DialogResult.No, DialogResult.No)
             Assert.False(h.Send())
             Assert.Equal({"Ann, there's no attachment, send anyway (hit cancel to send and turn this feature off permanently)?"}, d.Seen)
+            ' Sent while another window is active, the mail itself is checked.
+            h.Open("A1")
+            Assert.False(h.Send("M2"))
+            Assert.Equal(2, d.Seen.Count)
         End Using
+        h.Open("M2")
         Using d As New Dialogs(DialogResult.Cancel)
             Assert.True(h.Send())
         End Using
