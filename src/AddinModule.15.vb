@@ -40,10 +40,12 @@ Partial Public Class AddinModule
                     MsgBox("Opening appointment series instead of this specific meeting occurrence")
                 End Try
                 ' For a recurring meeting this returns the series; getMeetingOccurrence maps it to
-                ' the stored occurrence.
+                ' the stored occurrence, and the series is released once replaced.
                 aAppt = OutlookApp.GetNamespace("MAPI").GetItemFromID(entryID)
                 If hasRecurrence Then
-                    aAppt = getMeetingOccurrence(aAppt, start)
+                    Dim series As Outlook.AppointmentItem = aAppt
+                    aAppt = getMeetingOccurrence(series, start)
+                    If Not aAppt Is series Then release(series)
                 End If
                 If Not aAppt Is Nothing Then
                     Try
@@ -106,6 +108,8 @@ Partial Public Class AddinModule
                         ' required, optional and resource roles are kept.
                         tmpOutlookRec = bMeeting.Recipients.Add(tmpRec.AddressEntry.Address)
                         tmpOutlookRec.Type = tmpRec.Type
+                        release(tmpOutlookRec)
+                        release(tmpRec)
 
                     Next
 
@@ -161,7 +165,7 @@ Partial Public Class AddinModule
 
 
         Catch ex As System.Exception
-            'do nothing
+            MsgBox("CalmeDor Error: " & ex.Message)
         Finally
             release(oDoc)
 
@@ -177,12 +181,13 @@ Partial Public Class AddinModule
     ''' if at least one matched.
     ''' </summary>
     Public Function File_RemoveRecentDoc(ByVal a_f As String) As Boolean
-        Dim i As Word.RecentFile
+        Dim i As Integer
         Dim result As Boolean = False
 
-        For Each i In WordApp.RecentFiles
-            If WordApp.RecentFiles(i.Index).Name = a_f Then
-                WordApp.RecentFiles(i.Index).Delete()
+        ' From the last entry back, so a deletion does not shift the entries still to be read.
+        For i = WordApp.RecentFiles.Count To 1 Step -1
+            If WordApp.RecentFiles(i).Name = a_f Then
+                WordApp.RecentFiles(i).Delete()
                 result = True
             End If
         Next
@@ -221,7 +226,9 @@ Partial Public Class AddinModule
 
                     ourAppt = ourApp.GetNamespace("MAPI").GetItemFromID(entryID)
                     If hasRecurrence Then
-                        ourAppt = getMeetingOccurrence(ourAppt, start)
+                        Dim series As Outlook.AppointmentItem = ourAppt
+                        ourAppt = getMeetingOccurrence(series, start)
+                        If Not ourAppt Is series Then release(series)
                     End If
                     If Not ourAppt Is Nothing Then
                         '' this should open the derived appointment. 

@@ -18,8 +18,8 @@ Partial Public Class AddinModule
 #Region "Meeting Summary (Stopped working in Outlook 2013)"
     ''' <summary>
     ''' Lists every calendar item in the window set by the back and forward settings, grouped by
-    ''' category. It copies the text to the clipboard and shows it. Errors are swallowed and only
-    ''' shown when DEBUG is on.
+    ''' category. It copies the text to the clipboard and shows it. A failure of Redemption is shown
+    ''' instead of a summary.
     ''' </summary>
     Public Sub meetingSummary(ByVal oOutlookApp As Outlook._Application)
         Dim sAns As String
@@ -67,6 +67,7 @@ Partial Public Class AddinModule
             ' RDOItems is indexed from 1.
             For iCount = 1 To mapiItems.Count
 
+                release(mapiObj)
                 mapiObj = mapiItems.Item(iCount)
 
                 'The following line removes " FW: "from being at the start of a 'mtg name' . Say your meeting was 
@@ -112,10 +113,11 @@ Partial Public Class AddinModule
 
             ' Catch in case Redemption is borked
         Catch ex As Exception
-            If DEBUG Then MsgBox("BAM!!!:" & ex.Message)
+            MsgBox("BAM!!!:" & ex.Message)
+            Exit Sub
         Finally
             ' Release runs even when the session or folder fails. Items go first and the session
-            ' last. Whatever was gathered before a failure is still shown below.
+            ' last.
             release(mapiObj)
             release(mapiItems)
             release(oItems)
@@ -216,10 +218,13 @@ Partial Public Class AddinModule
                     If DEBUG Then MsgBox("Item did not meet start criteria: " & oFilteredItems.Item(iCount).subject & ", Start: " & oAppt.Start.ToString("ddd d MMM"))
 
                 End If
+                release(oAppt)
+                iCount += 1
             Next
 
         Catch ex As Exception
-            If DEBUG Then MsgBox("BAM!!!:" & ex.Message)
+            MsgBox("BAM!!!:" & ex.Message)
+            Exit Sub
         Finally
             release(oAppt)
             release(oFilteredItems)
@@ -276,7 +281,7 @@ Partial Public Class AddinModule
         Dim iForwardNumber As Integer = My.Settings.meetingsummaryforward
 
         Dim dateBackString As String
-        dateBackString = String.Format(Microsoft.VisualBasic.DateAdd("d", iBackNumber, Today.Date), "mm/dd/yyyy hh:mm AMPM")
+        dateBackString = Format(Microsoft.VisualBasic.DateAdd("d", iBackNumber, Today.Date), "MM/dd/yyyy hh:mm tt")
         dateBackString = "Meeting Summary - Days Back?" & vbCrLf & "For example, " & iBackNumber & " shows meetings starting from " & dateBackString & ")"
         Try
             iBackNumber = My.Settings.meetingsummaryback
@@ -289,8 +294,8 @@ Partial Public Class AddinModule
             My.Settings.Save()
 
             iBackNumber = My.Settings.meetingsummaryback
-            dateBackString = String.Format(Microsoft.VisualBasic.DateAdd("d", iBackNumber, Today.Date), "mm/dd/yyyy hh:mm AMPM")
-            MsgBox("Meeting Summary will show meetings from: " & vbCrLf & "   " & dateBackString & " to " & String.Format(Microsoft.VisualBasic.DateAdd("d", iForwardNumber, Today.Date), "mm/dd/yyyy hh:mm AMPM"))
+            dateBackString = Format(Microsoft.VisualBasic.DateAdd("d", iBackNumber, Today.Date), "MM/dd/yyyy hh:mm tt")
+            MsgBox("Meeting Summary will show meetings from: " & vbCrLf & "   " & dateBackString & " to " & Format(Microsoft.VisualBasic.DateAdd("d", iForwardNumber, Today.Date), "MM/dd/yyyy hh:mm tt"))
         Catch ex As System.Exception
             MsgBox("BAM!!! You must enter an integer" & vbCrLf & vbCrLf & ex.Message)
         End Try
@@ -301,7 +306,7 @@ Partial Public Class AddinModule
         Dim iBackNumber As Integer = My.Settings.meetingsummaryback
 
         Dim dateForwardtring As String
-        dateForwardtring = String.Format(Microsoft.VisualBasic.DateAdd("d", iForwardNumber, Today.Date), "mm/dd/yyyy hh:mm AMPM")
+        dateForwardtring = Format(Microsoft.VisualBasic.DateAdd("d", iForwardNumber, Today.Date), "MM/dd/yyyy hh:mm tt")
         dateForwardtring = "Meeting Summary - Days Forward?" & vbCrLf & "For example, " & iForwardNumber & " shows meetings through " & dateForwardtring & ")"
         Try
             iForwardNumber = My.Settings.meetingsummaryforward
@@ -313,8 +318,8 @@ Partial Public Class AddinModule
             My.Settings.Save()
 
             iForwardNumber = My.Settings.meetingsummaryforward
-            dateForwardtring = String.Format(Microsoft.VisualBasic.DateAdd("d", iForwardNumber, Today.Date), "mm/dd/yyyy hh:mm AMPM")
-            MsgBox("Meeting Summary will show meetings starting " & vbCrLf & "  " & String.Format(Microsoft.VisualBasic.DateAdd("d", iBackNumber, Today.Date), "mm/dd/yyyy hh:mm AMPM") & " to " & dateForwardtring)
+            dateForwardtring = Format(Microsoft.VisualBasic.DateAdd("d", iForwardNumber, Today.Date), "MM/dd/yyyy hh:mm tt")
+            MsgBox("Meeting Summary will show meetings starting " & vbCrLf & "  " & Format(Microsoft.VisualBasic.DateAdd("d", iBackNumber, Today.Date), "MM/dd/yyyy hh:mm tt") & " to " & dateForwardtring)
         Catch ex As System.Exception
             MsgBox("BAM!!! You must enter an integer" & vbCrLf & vbCrLf & ex.Message)
         End Try
