@@ -186,9 +186,12 @@ Partial Public Class AddinModule
                                 .Forward = True
                                 'https://msdn.microsoft.com/en-us/library/office/ff839533.aspx
                             End With
-                            .Find.Execute()
-                            .EndKey(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdStory, Extend:=Microsoft.Office.Interop.Word.WdMovementType.wdExtend)
-                            .Delete(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdCharacter, Count:=1)
+                            ' A body may name Skype without the dotted line; then Find fails and
+                            ' leaves the control selected, so nothing is cut.
+                            If .Find.Execute() Then
+                                .EndKey(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdStory, Extend:=Microsoft.Office.Interop.Word.WdMovementType.wdExtend)
+                                .Delete(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdCharacter, Count:=1)
+                            End If
                         End With
 
                     ElseIf InStr(rngBookmark.Text, "Quick Entry Information", CompareMethod.Text) > 0 Then

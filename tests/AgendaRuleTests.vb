@@ -31,6 +31,7 @@ Public Class AgendaRuleTests
         Dim doc = Fill("Join Skype Meeting https://meet.lync.com/acme/xyz here", "Call +44 20 7946 0958", "Conference ID: 7788")
         Assert.Contains("Call in: +44 20 7946 0958, code 7788", doc.Text)
         Assert.Equal("Skype Meeting", doc.Links().Single().Item1)
+        Assert.Contains("NOTES" & vbCrLf & "Join Skype Meeting https://meet.lync.com/acme/xyz here", doc.Text)
         Assert.Equal("Online: n/a", Fill("No dial-in today.").Text.Split({vbCrLf}, StringSplitOptions.None).Single(Function(l) l.StartsWith("Online:")))
     End Sub
 
