@@ -162,16 +162,16 @@ Partial Public Class AddinModule
                                 Dim sLinkText As String = "Join Online Meeting"
                                 'get online meeting location
                                 If (InStr(bodyText, "webex", vbTextCompare)) Then
-                                    r = regexSearch(New String() {"(http(?:s?)\:[^>]+webex[^"" ]+)", "(http(?:s?)\:\/\/[^ >]+)"}, bodyText, "n/a")
+                                    r = regexSearch(New String() {"(http(?:s?)\:[^\s>]+webex[^""\s]+)", "(http(?:s?)\:\/\/[^\s>]+)"}, bodyText, "n/a")
                                     sLinkText = "WebEx Meeting"
                                 ElseIf (InStr(bodyText, "livemeeting", vbTextCompare)) Then
-                                    r = regexSearch(New String() {"(<http(?s?)\://{1}[^>]+livemeeting[^>]+)"}, bodyText, "n/a")
+                                    r = regexSearch(New String() {"<(http(?:s?)\://{1}[^>]+livemeeting[^>]+)"}, bodyText, "n/a")
                                     sLinkText = "Live Meeting"
                                 ElseIf (InStr(bodyText, "teamviewer", vbTextCompare)) Then
-                                    r = regexSearch(New String() {"(http(?s?)\://{1}[^\s""']+teamviewer[^""'\n]+)"}, bodyText, "n/a")
+                                    r = regexSearch(New String() {"(http(?:s?)\://{1}[^\s""']+teamviewer[^\s""']+)"}, bodyText, "n/a")
                                     sLinkText = "TeamViewer Meeting"
                                 Else
-                                    r = regexSearch(New String() {"(http(?:s?)\:\/\/[^ >]+)"}, bodyText, "n/a")
+                                    r = regexSearch(New String() {"(http(?:s?)\:\/\/[^\s>]+)"}, bodyText, "n/a")
                                 End If
                                 ' "n/a" means no link was found, so the control gets that text
                                 ' instead of being replaced by a hyperlink.

@@ -165,19 +165,19 @@ Partial Public Class AddinModule
                     ' With Option Strict Off, the InStr position is used as a Boolean, so any
                     ' nonzero position counts as found.
                     If InStr(fullApptData, "webex", CompareMethod.Text) Then
-                        onlineLink = regexSearch({"(http(?:s?)\:[^>]+webex[^"" ]+)", "(http(?:s?)\:\/\/[^ >]+)"}, fullApptData, "n/a")
+                        onlineLink = regexSearch({"(http(?:s?)\:[^\s>]+webex[^""\s]+)", "(http(?:s?)\:\/\/[^\s>]+)"}, fullApptData, "n/a")
                         onlineLinkLabel = "WebEx Meeting"
                     ElseIf InStr(fullApptData, "Join Skype Meeting", CompareMethod.Text) > 0 Then
-                        onlineLink = regexSearch({"(http(?:s?).+?meet.lync[^ >""]+)"}, fullApptData, "n/a")
+                        onlineLink = regexSearch({"(http(?:s?).+?meet.lync[^\s>""]+)"}, fullApptData, "n/a")
                         onlineLinkLabel = "Skype Meeting"
                     ElseIf InStr(fullApptData, "livemeeting", CompareMethod.Text) Then
-                        onlineLink = regexSearch({"(<http(?s?)\: //{1}[^>]+livemeeting[^>]+)"}, fullApptData, "n/a")
+                        onlineLink = regexSearch({"<(http(?:s?)\://{1}[^>]+livemeeting[^>]+)"}, fullApptData, "n/a")
                         onlineLinkLabel = "Live Meeting"
                     ElseIf InStr(fullApptData, "teamviewer", CompareMethod.Text) Then
-                        onlineLink = regexSearch({"(http(?s?)\://{1}[^\s""']+teamviewer[^""'\n]+)"}, fullApptData, "n/a")
+                        onlineLink = regexSearch({"(http(?:s?)\://{1}[^\s""']+teamviewer[^\s""']+)"}, fullApptData, "n/a")
                         onlineLinkLabel = "TeamViewer Meeting"
                     Else
-                        onlineLink = regexSearch({"(http(?:s?)\:\/\/[^ >]+)"}, fullApptData, "n/a")
+                        onlineLink = regexSearch({"(http(?:s?)\:\/\/[^\s>]+)"}, fullApptData, "n/a")
                     End If
                     ' add the online meeting link as a hyperlink.  Try twice, the first time uses the default shading
                     If onlineLink = "n/a" Then

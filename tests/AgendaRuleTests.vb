@@ -16,6 +16,7 @@ Public Class AgendaRuleTests
         Dim doc = Fill("Join the WebEx meeting https://acme.webex.com/join/123 now", "Meeting Number: 123 456 789", "Meeting Password: abc12")
         Assert.Contains("Call in: n/a, code 123 456 789 (Password: abc12), password abc12", doc.Text)
         Assert.Equal({Tuple.Create("WebEx Meeting", "https://acme.webex.com/join/123")}, doc.Links())
+        Assert.Equal("https://acme.webex.com/j/1", Fill("Join: https://acme.webex.com/j/1", "Help: https://acme.webex.com/help").Links().Single().Item2)
     End Sub
 
     <Fact>
@@ -32,6 +33,11 @@ Public Class AgendaRuleTests
         Assert.Contains("Call in: +44 20 7946 0958, code 7788", doc.Text)
         Assert.Equal("Skype Meeting", doc.Links().Single().Item1)
         Assert.Contains("NOTES" & vbCrLf & "Join Skype Meeting https://meet.lync.com/acme/xyz here", doc.Text)
+        Assert.Equal("https://meet.example.com/x", Fill("Join online: https://meet.example.com/x", "Bring the figures.").Links().Single().Item2)
+        Using d As New Dialogs()
+            Assert.Equal({Tuple.Create("Live Meeting", "https://www.livemeeting.com/cc/acme/join?id=1")}, Fill("Join the Live Meeting <https://www.livemeeting.com/cc/acme/join?id=1>").Links())
+            Assert.Equal({Tuple.Create("TeamViewer Meeting", "https://start.teamviewer.com/m123")}, Fill("Connect: https://start.teamviewer.com/m123", "Bring the logs.").Links())
+        End Using
         Assert.Equal("Online: n/a", Fill("No dial-in today.").Text.Split({vbCrLf}, StringSplitOptions.None).Single(Function(l) l.StartsWith("Online:")))
     End Sub
 
