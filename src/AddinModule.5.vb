@@ -28,11 +28,11 @@ Partial Public Class AddinModule
         Dim p As New Progress 'プログレスバー
         Try
             wDoc = createWordDocument(wapp, a_openedByMe)
-            ' The appointment's EntryID is stored as the custom property "mfmsgid", which ties the
-            ' document back to its Outlook item.
-            wDoc.CustomDocumentProperties.Add(Name:="mfmsgid", LinkToContent:=False, Value:=apptItem.EntryID, type:=MsoDocProperties.msoPropertyTypeString)
 
             If Not wDoc Is Nothing Then
+                ' The appointment's EntryID is stored as the custom property "mfmsgid", which ties the
+                ' document back to its Outlook item.
+                wDoc.CustomDocumentProperties.Add(Name:="mfmsgid", LinkToContent:=False, Value:=apptItem.EntryID, type:=MsoDocProperties.msoPropertyTypeString)
                 If DEBUG Then
                     wapp.Visible = True
                     wapp.ScreenUpdating = True
@@ -123,9 +123,10 @@ Partial Public Class AddinModule
                                 Dim s As String = appt.Body
                                 ' The body is cut before the "Quick Entry Information" heading, so
                                 ' the dial-in block stays out of the notes. Length i - 2 also
-                                ' drops the one character just before the heading.
+                                ' drops the one character just before the heading; a heading at the
+                                ' very start leaves nothing.
                                 Dim i As Integer = InStr(s, "Quick Entry Information", vbTextCompare)
-                                If i > 0 Then s = Left(s, i - 2)
+                                If i > 0 Then s = Left(s, Math.Max(i - 2, 0))
                                 If a_copyRTFBody Then
                                     FillBookMark(cc, wDoc, s, copyRTFBody(apptItem), True) ' added format true so we can do the toll-free calls and have formatting
                                 Else
@@ -181,7 +182,6 @@ Partial Public Class AddinModule
                                     'delete contentcontrol, paste "JOIN ONLINE MEETING" in its place, and link.
                                     Dim cc2 As Word.Bookmark = Nothing
                                     Dim r2 As Word.Range = Nothing
-                                    cc = Nothing
                                     Try
                                         cc.Temporary = True
                                         If Not cc Is Nothing Then
@@ -227,6 +227,7 @@ Partial Public Class AddinModule
 
 
         Catch ex As Exception
+            MsgBox("Error creating agenda: " & ex.ToString)
             ' After a failure, Word is made visible unless the caller asked to show the document,
             ' so a half-filled document is not left hidden.
             If (Not a_showDoc) And (Not wapp.Visible) Then wapp.Visible = True
