@@ -105,7 +105,7 @@ Partial Public Class AddinModule
                         body = Microsoft.VisualBasic.Left(body, loc - 2)
                     Else
                         loc = InStr(body, ".........................................................................................................................................", CompareMethod.Text)
-                        If loc > 0 Then body = Microsoft.VisualBasic.Left(body, loc - 2)
+                        If loc > 0 Then body = Microsoft.VisualBasic.Left(body, Math.Max(loc - 2, 0))
                     End If
                     If a_copyRTFBody Then
                         FillBookMark(wDoc, "MTG_BODY", body, copyRTFBody(apptItem), True)
@@ -188,9 +188,9 @@ Partial Public Class AddinModule
                         Dim ctrl As word.ContentControl = Nothing
                         Try
                             ctrl = getControl(wDoc, "MTG_ONLINELINK")
-                            ctrl.Temporary = True
                             ' See if it's possible to add a hyperlink to the bookmark
                             If Not ctrl Is Nothing Then
+                                ctrl.Temporary = True
                                 ' The hyperlink goes where the content control was. MoveLeft
                                 ' collapses the selection to the control's start, and
                                 ' Delete(False) removes the control together with its text.
