@@ -184,13 +184,12 @@ Partial Public Class AddinModule
 
 
     Private Function isWordOpen() As Boolean
-        Dim wapp As System.Windows.Forms.Application = Nothing
+        Dim wapp As Word.Application = Nothing
         Dim found As Boolean = False
         Try
-            wapp = Marshal.GetActiveObject("test meeting_6Apr17.docx")
+            wapp = Marshal.GetActiveObject("Word.Application")
             found = True
         Catch COMException As System.Exception
-            wapp = GetObject("test meeting_6Apr17.docx")
             found = (Process.GetProcessesByName("WORD").Count > 0)
         Finally
             release(wapp)
