@@ -100,8 +100,8 @@ Partial Public Class AddinModule
                 End If
 
                 ' add trailing stuff if present                
-                If c2idx > Len(a_s) Then
-                    newS = newS & Mid(a_s, c2idx, Len(a_s) - c2idx - Len(a_delimchar2))
+                If c2idx < Len(a_s) Then
+                    newS = newS & Mid(a_s, c2idx + Len(a_delimchar2))
                 End If
 
             End If
