@@ -245,7 +245,7 @@ Partial Public Class AddinModule
             Dim c_ctrl As Microsoft.Office.Interop.Word.ContentControl = getControl(a_wDoc, a_bookmark)
 
             If Not c_ctrl Is Nothing Then
-                Dim a_bm As Microsoft.Office.Interop.Word.Bookmark = c_ctrl.Range
+                Dim a_bm As Microsoft.Office.Interop.Word.Range = c_ctrl.Range
                 insertDropDownList(a_bm, a_listname, a_default, ctrlList, contentControlType)
             End If
         Catch ex As Exception
@@ -294,8 +294,8 @@ Partial Public Class AddinModule
         End Try
     End Function
 
-    Public Sub insertDropDownList(ByRef a_bookmark As Microsoft.Office.Interop.Word.Bookmark, ByVal a_title As String, ByVal a_default As String, ByVal a_itemhash As System.Collections.Hashtable, Optional ByVal contentControlType As Microsoft.Office.Interop.Word.WdContentControlType = Microsoft.Office.Interop.Word.WdContentControlType.wdContentControlDropdownList)
-        Dim objRange As Microsoft.Office.Interop.Word.Range = a_bookmark.Range
+    Public Sub insertDropDownList(ByRef a_range As Microsoft.Office.Interop.Word.Range, ByVal a_title As String, ByVal a_default As String, ByVal a_itemhash As System.Collections.Hashtable, Optional ByVal contentControlType As Microsoft.Office.Interop.Word.WdContentControlType = Microsoft.Office.Interop.Word.WdContentControlType.wdContentControlDropdownList)
+        Dim objRange As Microsoft.Office.Interop.Word.Range = a_range
         Dim objCC As Microsoft.Office.Interop.Word.ContentControl = objRange.ContentControls.Add(contentControlType)
 
         With objCC
