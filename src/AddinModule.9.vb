@@ -51,7 +51,8 @@ Partial Public Class AddinModule
                 My.Settings.AgendaTemplate = userFilePath
                 My.Settings.Save()
             Catch exc2 As System.Exception
-                MsgBox("CalmeDor Error: Unable to open appointment template '" & tofile & "'")
+                ' Names the file the user picked, or the stored one when the pick was cancelled.
+                MsgBox("CalmeDor Error: Unable to open appointment template '" & If(userFilePath = "", tofile, userFilePath) & "'")
             End Try
         Finally
             ' This runs on every path, including when no document opened and wdoc is still
