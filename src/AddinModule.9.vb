@@ -222,7 +222,8 @@ Partial Public Class AddinModule
         Try
 
             If TypeName(inspector.currentItem) = "AppointmentItem" Then
-                'Maybe sometime in the future we can work on resolving the MAPI bugs for Outlook 2003 and earlier. But right now we will just not show the Attachment button
+                ' The attachment check on send runs only below MINVERSIONFORATTACHMENTWARNING (see
+                ' ItemSend), so its button is shown there and hidden from that version on.
                 If CInt(Left(OutlookApp.Version, 2)) < MINVERSIONFORATTACHMENTWARNING Then
                     AdxRibbonButtonAttachmentCheck.Visible = True
                     AdxRibbonButtonAttachmentCheck.Caption = "Attachment Check: " & IIf(My.Settings.attachmentwarning, "On", "Off")
