@@ -62,12 +62,14 @@ Module OfficeUtils
             properties(projectproperty).Delete()
         End If
         properties.Add(projectproperty, False, MsoDocProperties.msoPropertyTypeString, value, Reflection.Missing.Value)
+        release(properties)
+        release(oWDoc)
 
     End Sub
 
     ''' <summary>
-    ''' This returns Nothing when the property is missing or unreadable, after showing a message
-    ''' box.
+    ''' This returns Nothing when the property is missing or unreadable. A missing one is the
+    ''' normal case of the existence checks above, so nothing is shown.
     ''' </summary>
     Friend Function ReadDocumentProperty(ByVal wDoc As Word.Document, ByVal propertyName As String, Optional ByVal DeleteIfFound As Boolean = False) As String
         'properties can be found at ThisDocument.CustomDocumentProperties
@@ -78,8 +80,6 @@ Module OfficeUtils
             ' A Boolean property comes back as its string form, for example "True".
             result = cdp.Item(propertyName).Value
         Catch ex As Exception
-            MsgBox("BAM!!! Error trying to read Word Custom Document Property '" + propertyName + "'" + vbCrLf + _
-                    ex.Message)
         Finally
             release(cdp)
         End Try
