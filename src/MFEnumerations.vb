@@ -24,12 +24,13 @@ Module MFEnumerations
         End Get
         Set(ByVal value As String)
 
-            ' A failure writing to the license store is ignored. The user setting and cache are
-            ' still updated.
+            ' A failure writing to the license store goes to the caller and leaves the user setting
+            ' and cache as they were, since the getter would read the old stored location first.
             Try
                 Dim l As New License
                 l.setTemplateLocation(value)
             Catch ex As Exception
+                Throw
             End Try
 
             My.Settings.AgendaTemplate = value
