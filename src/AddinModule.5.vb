@@ -28,11 +28,11 @@ Partial Public Class AddinModule
         Dim p As New Progress 'プログレスバー
         Try
             wDoc = createWordDocument(wapp, a_openedByMe)
-            ' The appointment's EntryID is stored as the custom property "mfmsgid", which ties the
-            ' document back to its Outlook item.
-            wDoc.CustomDocumentProperties.Add(Name:="mfmsgid", LinkToContent:=False, Value:=apptItem.EntryID, type:=MsoDocProperties.msoPropertyTypeString)
 
             If Not wDoc Is Nothing Then
+                ' The appointment's EntryID is stored as the custom property "mfmsgid", which ties the
+                ' document back to its Outlook item.
+                wDoc.CustomDocumentProperties.Add(Name:="mfmsgid", LinkToContent:=False, Value:=apptItem.EntryID, type:=MsoDocProperties.msoPropertyTypeString)
                 If DEBUG Then
                     wapp.Visible = True
                     wapp.ScreenUpdating = True
@@ -123,9 +123,10 @@ Partial Public Class AddinModule
                                 Dim s As String = appt.Body
                                 ' The body is cut before the "Quick Entry Information" heading, so
                                 ' the dial-in block stays out of the notes. Length i - 2 also
-                                ' drops the one character just before the heading.
+                                ' drops the one character just before the heading; a heading at the
+                                ' very start leaves nothing.
                                 Dim i As Integer = InStr(s, "Quick Entry Information", vbTextCompare)
-                                If i > 0 Then s = Left(s, i - 2)
+                                If i > 0 Then s = Left(s, Math.Max(i - 2, 0))
                                 If a_copyRTFBody Then
                                     FillBookMark(cc, wDoc, s, copyRTFBody(apptItem), True) ' added format true so we can do the toll-free calls and have formatting
                                 Else
@@ -162,16 +163,16 @@ Partial Public Class AddinModule
                                 Dim sLinkText As String = "Join Online Meeting"
                                 'get online meeting location
                                 If (InStr(bodyText, "webex", vbTextCompare)) Then
-                                    r = regexSearch(New String() {"(http(?:s?)\:[^>]+webex[^"" ]+)", "(http(?:s?)\:\/\/[^ >]+)"}, bodyText, "n/a")
+                                    r = regexSearch(New String() {"(http(?:s?)\:[^\s>]+webex[^""\s]+)", "(http(?:s?)\:\/\/[^\s>]+)"}, bodyText, "n/a")
                                     sLinkText = "WebEx Meeting"
                                 ElseIf (InStr(bodyText, "livemeeting", vbTextCompare)) Then
-                                    r = regexSearch(New String() {"(<http(?s?)\://{1}[^>]+livemeeting[^>]+)"}, bodyText, "n/a")
+                                    r = regexSearch(New String() {"<(http(?:s?)\://{1}[^>]+livemeeting[^>]+)"}, bodyText, "n/a")
                                     sLinkText = "Live Meeting"
                                 ElseIf (InStr(bodyText, "teamviewer", vbTextCompare)) Then
-                                    r = regexSearch(New String() {"(http(?s?)\://{1}[^\s""']+teamviewer[^""'\n]+)"}, bodyText, "n/a")
+                                    r = regexSearch(New String() {"(http(?:s?)\://{1}[^\s""']+teamviewer[^\s""']+)"}, bodyText, "n/a")
                                     sLinkText = "TeamViewer Meeting"
                                 Else
-                                    r = regexSearch(New String() {"(http(?:s?)\:\/\/[^ >]+)"}, bodyText, "n/a")
+                                    r = regexSearch(New String() {"(http(?:s?)\:\/\/[^\s>]+)"}, bodyText, "n/a")
                                 End If
                                 ' "n/a" means no link was found, so the control gets that text
                                 ' instead of being replaced by a hyperlink.
@@ -181,7 +182,6 @@ Partial Public Class AddinModule
                                     'delete contentcontrol, paste "JOIN ONLINE MEETING" in its place, and link.
                                     Dim cc2 As Word.Bookmark = Nothing
                                     Dim r2 As Word.Range = Nothing
-                                    cc = Nothing
                                     Try
                                         cc.Temporary = True
                                         If Not cc Is Nothing Then
@@ -227,6 +227,7 @@ Partial Public Class AddinModule
 
 
         Catch ex As Exception
+            MsgBox("Error creating agenda: " & ex.ToString)
             ' After a failure, Word is made visible unless the caller asked to show the document,
             ' so a half-filled document is not left hidden.
             If (Not a_showDoc) And (Not wapp.Visible) Then wapp.Visible = True

@@ -100,8 +100,8 @@ Partial Public Class AddinModule
                 End If
 
                 ' add trailing stuff if present                
-                If c2idx > Len(a_s) Then
-                    newS = newS & Mid(a_s, c2idx, Len(a_s) - c2idx - Len(a_delimchar2))
+                If c2idx < Len(a_s) Then
+                    newS = newS & Mid(a_s, c2idx + Len(a_delimchar2))
                 End If
 
             End If
@@ -184,13 +184,12 @@ Partial Public Class AddinModule
 
 
     Private Function isWordOpen() As Boolean
-        Dim wapp As System.Windows.Forms.Application = Nothing
+        Dim wapp As Word.Application = Nothing
         Dim found As Boolean = False
         Try
-            wapp = Marshal.GetActiveObject("test meeting_6Apr17.docx")
+            wapp = Marshal.GetActiveObject("Word.Application")
             found = True
         Catch COMException As System.Exception
-            wapp = GetObject("test meeting_6Apr17.docx")
             found = (Process.GetProcessesByName("WORD").Count > 0)
         Finally
             release(wapp)
