@@ -59,7 +59,7 @@ Partial Public Class AddinModule
         Dim l_ccAssignee As Word.ContentControl = Nothing
 
         Try
-            Dim ofirstrow As Integer = 0
+            Dim oassigneecol As Integer = 0
             Dim otablecol As Integer = 0
 
             'find the due date column
@@ -76,13 +76,13 @@ Partial Public Class AddinModule
                 WordApp.Selection.MoveLeft(Word.WdUnits.wdCharacter, 1)
                 ' This holds the assignee column number, which is passed to Sort as the primary
                 ' key.
-                ofirstrow = WordApp.Selection.Information(Word.WdInformation.wdStartOfRangeColumnNumber)
+                oassigneecol = WordApp.Selection.Information(Word.WdInformation.wdStartOfRangeColumnNumber)
                 WordApp.Selection.HomeKey(Word.WdUnits.wdRow)
                 WordApp.Selection.HomeKey(Word.WdUnits.wdColumn)
                 ' The assignee is the primary key and the due date the secondary key, so rows for
                 ' the same assignee come out in date order. The True argument keeps the header row
                 ' out of the sort.
-                WordApp.Selection.Sort(True, ofirstrow, Word.WdSortFieldType.wdSortFieldAlphanumeric, Word.WdSortOrder.wdSortOrderAscending, otablecol, Word.WdSortFieldType.wdSortFieldDate, Word.WdSortOrder.wdSortOrderAscending)
+                WordApp.Selection.Sort(True, oassigneecol, Word.WdSortFieldType.wdSortFieldAlphanumeric, Word.WdSortOrder.wdSortOrderAscending, otablecol, Word.WdSortFieldType.wdSortFieldDate, Word.WdSortOrder.wdSortOrderAscending)
                 WordApp.Selection.MoveLeft(Word.WdUnits.wdCharacter, 1)
 
             Else
@@ -169,28 +169,28 @@ Partial Public Class AddinModule
 
     End Sub
 
-    Public Function recurseTable(ByVal t As Word.Table) As Word.Table
-        Dim t2 As Word.Table = Nothing
+    Public Function recurseTable(ByVal a_table As Word.Table) As Word.Table
+        Dim l_found As Word.Table = Nothing
         ' This is a depth-first search. Only tables with no nested tables are tested against the
         ' ID, so a table that contains other tables is never returned itself.
-        If t.Tables.Count > 0 Then
-            ' If no nested table matches, t2 ends holding the last Nothing returned by the
+        If a_table.Tables.Count > 0 Then
+            ' If no nested table matches, l_found ends holding the last Nothing returned by the
             ' recursion, so the function returns Nothing.
-            For Each t2 In t.Tables
-                t2 = recurseTable(t2)
-                If t2 IsNot Nothing Then
+            For Each l_found In a_table.Tables
+                l_found = recurseTable(l_found)
+                If l_found IsNot Nothing Then
                     Exit For
                 End If
             Next
         Else
-            Dim l_title As String = CStr(CallByName(t, "Title", CallType.Get))
-            If t.ID = "MF_RAID" Then
-                t2 = t
+            Dim l_title As String = CStr(CallByName(a_table, "Title", CallType.Get))
+            If a_table.ID = "MF_RAID" Then
+                l_found = a_table
             Else
-                t2 = Nothing
+                l_found = Nothing
             End If
         End If
-        Return t2
+        Return l_found
     End Function
 
 
