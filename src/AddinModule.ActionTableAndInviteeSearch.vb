@@ -198,8 +198,7 @@ Partial Public Class AddinModule
 
 #Region "Content Control utilities"
     Private Sub AdxRibbonButtonSubject_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonSubject.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub insertControl(a_controlname As String)
@@ -236,84 +235,68 @@ Partial Public Class AddinModule
     End Sub
 
     Private Sub AdxRibbonButtonLocation_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonLocation.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonOrganizer_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonOrganizer.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonBody_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonBody.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonStart_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonStart.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonEnd_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonEnd.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
 
     Private Sub AdxRibbonButtonStartEnd_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonStartEnd.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonALLINVITEES_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonALLINVITEES.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonPickListEditable_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonPickListEditable.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonDuration_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonDuration.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonPickListNotEditable_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonPickListNotEditable.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonNumberInvitees_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonNumberInvitees.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonTimeZone_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonTimeZone.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonStartDayOfWeek_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonStartDayOfWeek.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonCallinNumber_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonCallinNumber.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonCallInCode_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonCallInCode.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
     Private Sub AdxRibbonButtonOnlineLink_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButtonOnlineLink.OnClick
-        Dim r = CType(sender, ADXRibbonButton)
-        insertControl(r.SuperTip)
+        insertControl(CType(sender, ADXRibbonButton).SuperTip)
     End Sub
 
 #End Region
@@ -328,8 +311,7 @@ Partial Public Class AddinModule
 
     Private Function getInviteeToFind() As String
         ' Matching elsewhere uses CompareMethod.Text, so case does not affect the search.
-        Dim l_name As String = LCase(InputBox("Enter invitee to find", "Find Invitee"))
-        Return l_name
+        Return LCase(InputBox("Enter invitee to find", "Find Invitee"))
     End Function
 
 #End Region
@@ -351,8 +333,7 @@ Partial Public Class AddinModule
 
         Dim foundGroups As New Collections.Hashtable
         Dim key As Object
-        Dim l_names As Object = foundNames.Keys
-        For Each key In l_names
+        For Each key In foundNames.Keys
             If InStr(1, LCase(key), searchString, CompareMethod.Text) <> 0 Then
                 ' In delete mode no summary is built or shown here.
                 If Not deletePerson Then
@@ -437,10 +418,9 @@ Partial Public Class AddinModule
             release(a_recipients)
         End Try
 
-        Dim recipients As Object = retval.Keys
         numaddressees = 0
         Dim key As Object
-        For Each key In recipients
+        For Each key In retval.Keys
             ' Only entries stored with 1 are counted, so a group kept with 5 is left out. For
             ' example, {A:1, Team:5, B:1} gives 2.
             If retval(key) = 1 Then
