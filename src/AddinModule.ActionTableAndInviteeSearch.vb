@@ -377,7 +377,7 @@ Partial Public Class AddinModule
                             For Each a_addressee In recipient.AddressEntry.Members
                                 recurseGroup(a_addressee, retval, recipDetail, keepGroups)
                             Next
-                        ElseIf Not recipient.Type = 3 Then
+                        ElseIf Not recipient.Type = Outlook.OlMeetingRecipientType.olResource Then
                             addInvitee(retval, recipDetail, recipient, 1)
                         End If
                         'naive routine - just attempts the delete and errors out if a group.  
@@ -400,7 +400,7 @@ Partial Public Class AddinModule
                         ' If the group branch throws, the recipient is recorded as an individual
                         ' instead. Any failure in this fallback is ignored.
                         Try
-                            If Not recipient.Type = 3 Then
+                            If Not recipient.Type = Outlook.OlMeetingRecipientType.olResource Then
                                 addInvitee(retval, recipDetail, recipient, 1)
                             End If
                         Catch exPerson As Exception
