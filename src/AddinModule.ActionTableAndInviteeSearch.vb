@@ -331,19 +331,19 @@ Partial Public Class AddinModule
         Dim foundNames As Collections.Hashtable
         foundNames = decomposeGroup(sortedAddressees, True, searchString, deletePerson)
 
-        Dim foundGroups As New Collections.Hashtable
+        Dim matchingInvitees As New Collections.Hashtable
         Dim key As Object
         For Each key In foundNames.Keys
             If InStr(1, LCase(key), searchString, CompareMethod.Text) <> 0 Then
                 ' In delete mode no summary is built or shown here.
                 If Not deletePerson Then
-                    foundGroups(key) = 1
+                    matchingInvitees(key) = 1
                     result = result & "   " & key & vbCr
                 End If
             End If
         Next
 
-        If foundGroups.Keys.Count = 0 And Not deletePerson Then
+        If matchingInvitees.Keys.Count = 0 And Not deletePerson Then
             result = "NOT FOUND"
         ElseIf Not deletePerson Then
             result = "Found '" & searchString & "' in the following invitees:" & vbCr & result

@@ -22,15 +22,15 @@ Partial Public Class AddinModule
     Dim apptRcpt As Outlook.Recipient = Nothing
     Dim oAddressEntry As Outlook.AddressEntry = Nothing
     Dim invitees As Hashtable = New Hashtable
-    Dim rows As Integer = 0
+    Dim inviteeCount As Integer = 0
 
     Try
       ' Option Compare Text makes this type-name comparison case-insensitive.
       If TypeName(Me.OutlookApp.ActiveInspector.CurrentItem) = "AppointmentItem" Then
         oAppt = Me.OutlookApp.ActiveInspector.CurrentItem
-        invitees = decomposeRecipients(oAppt.Recipients, recipDetail, keepGroups, rows, searchString, deletePerson)
+        invitees = decomposeRecipients(oAppt.Recipients, recipDetail, keepGroups, inviteeCount, searchString, deletePerson)
       ElseIf TypeName(Me.OutlookApp.ActiveInspector.CurrentItem) = "MailItem" Then
-        invitees = decomposeRecipients(Me.OutlookApp.ActiveInspector.CurrentItem.Recipients, recipDetail, keepGroups, rows, searchString, deletePerson)
+        invitees = decomposeRecipients(Me.OutlookApp.ActiveInspector.CurrentItem.Recipients, recipDetail, keepGroups, inviteeCount, searchString, deletePerson)
       End If
     Finally
       release(oAddressEntry)
@@ -104,9 +104,9 @@ Partial Public Class AddinModule
           If Not (rcpt.DisplayType = Outlook.OlDisplayType.olPrivateDistList) And Not (rcpt.DisplayType = Outlook.OlDisplayType.olDistList) Then
             If rcpt.Type = Outlook.OlMeetingRecipientType.olOptional Then
               ' The name is read before Delete, because the recipient cannot be used afterwards.
-              Dim tempStorage = rcpt.Name
+              Dim recipName = rcpt.Name
               rcpt.Delete()
-              newRecip = appt.Recipients.Add(tempStorage)
+              newRecip = appt.Recipients.Add(recipName)
               newRecip.Type = Outlook.OlMeetingRecipientType.olOptional
               newRecip.Resolve()
 
@@ -403,32 +403,32 @@ Partial Public Class AddinModule
   ''' </summary>
   Private Function getRecipients() As String
     getRecipients = ""
-    Dim oApp As Outlook.AppointmentItem
+    Dim oAppt As Outlook.AppointmentItem
     Dim recip As Outlook.Recipient
 
     Try
-      oApp = _getAppointment()
+      oAppt = _getAppointment()
       recip = Nothing
-      oApp.Recipients.ResolveAll()
-      getRecipients = oApp.RequiredAttendees
-      Dim cnt As Integer = oApp.Recipients.Count
+      oAppt.Recipients.ResolveAll()
+      getRecipients = oAppt.RequiredAttendees
+      Dim cnt As Integer = oAppt.Recipients.Count
       If cnt > 0 Then
         Dim i As Integer = 0
         Dim validattendees(cnt - 1) As String
-        Dim organizer As Boolean = False
+        Dim organizerSkipped As Boolean = False
         Dim appOrganizer As String
         ' Organizer can be empty, so the sending account's display name is used instead.
-        If oApp.Organizer = "" Then
-          appOrganizer = oApp.SendUsingAccount.DisplayName
+        If oAppt.Organizer = "" Then
+          appOrganizer = oAppt.SendUsingAccount.DisplayName
         Else
-          appOrganizer = oApp.Organizer
+          appOrganizer = oAppt.Organizer
         End If
         Dim first As Boolean = True
-        For Each recip In oApp.Recipients
+        For Each recip In oAppt.Recipients
           If first Then
             first = False
-          ElseIf recip.Name = appOrganizer And Not organizer Then
-            organizer = True
+          ElseIf recip.Name = appOrganizer And Not organizerSkipped Then
+            organizerSkipped = True
           Else
             validattendees(i) = recip.Name
             i += 1
