@@ -521,7 +521,7 @@ Partial Public Class AddinModule
         Dim wdDoc As Word.Document = Nothing
         Dim wd As Word.Application = Nothing
 
-        Dim blnOpen As Boolean
+        Dim wordStarted As Boolean
         Dim alreadyOpen As Boolean = False
 
 
@@ -537,12 +537,12 @@ Partial Public Class AddinModule
 
             If System.IO.File.Exists(strReference) = True Then
 
-                wd = openWord(blnOpen)
+                wd = openWord(wordStarted)
 
                 ' lets try if we can get the word document
-                If blnOpen = False Then
+                If wordStarted = False Then
 
-                    ' Open documents are searched only when blnOpen comes back False.
+                    ' Open documents are searched only when wordStarted comes back False.
                     For Each wdDoc In wd.Documents
 
                         ' Option Compare Text makes this path match ignore case.

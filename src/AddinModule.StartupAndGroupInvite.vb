@@ -287,14 +287,13 @@ Partial Public Class AddinModule
   ''' </summary>
   Private Function openWordDoc(ByVal apptItem As Outlook.AppointmentItem, _
                                ByVal agendafilename As String) As Word.Document
-    Dim hasAgenda As Boolean = False
+    Dim wordStarted As Boolean = False
     Dim appWord As Word.Application = Nothing
     Dim doc As Word.Document = Nothing
 
     Try
       If isWordOpen() Then
-        Dim wordit As Word.Application = openWord(hasAgenda)
-        appWord = wordit
+        appWord = openWord(wordStarted)
 
         For Each doc In appWord.Documents
           If doc.FullName = agendafilename Then

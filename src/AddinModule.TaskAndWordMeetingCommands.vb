@@ -201,14 +201,14 @@ Partial Public Class AddinModule
         Dim ourApp As Outlook.Application = Nothing
         Dim CurrentDoc As Word.Document = Nothing
 
-        Dim wasRunning As Boolean = False
+        Dim outlookStarted As Boolean = False
         Dim entryID As String = ""
         Dim start As String = ""
         Dim hasRecurrence As Boolean = True
 
         Try
 
-            ourApp = GetOutlookApplicationObject(wasRunning)
+            ourApp = GetOutlookApplicationObject(outlookStarted)
 
 
             If Not ourApp Is Nothing Then
@@ -243,8 +243,8 @@ Partial Public Class AddinModule
         Finally
             release(ourAppt)
             release(CurrentDoc)
-            ' When wasRunning is True the reference is cleared first, so release receives Nothing.
-            If wasRunning Then ourApp = Nothing
+            ' When outlookStarted is True the reference is cleared first, so release receives Nothing.
+            If outlookStarted Then ourApp = Nothing
             release(ourApp)
 
         End Try
