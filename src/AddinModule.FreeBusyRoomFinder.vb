@@ -23,7 +23,7 @@ Partial Public Class AddinModule
 		unableToGetFreeBusy = False
 
 		Try
-			Dim FNameString As String
+			Dim freeBusySlots As String
 			Dim isBusy As Boolean
 			Dim unit As Integer = 15
 			Dim units As Integer
@@ -31,10 +31,10 @@ Partial Public Class AddinModule
 			Dim EndUnit As Integer
 
 			units = 60 / unit
-			FNameString = myRecipient.FreeBusy(StartDate.Date, unit)
+			freeBusySlots = myRecipient.FreeBusy(StartDate.Date, unit)
 			' FreeBusy returns one character per slot from midnight of StartDate, with "1" marking
 			' busy. Trimming to 1440 / 15 = 96 characters keeps just that day.
-			FNameString = Left(FNameString, 1440 / unit)
+			freeBusySlots = Left(freeBusySlots, 1440 / unit)
 
 			' Mid is 1-based, so slot N of the day is at position N + 1. For example, 9:30 gives 9
 			' * 4 + 1 + 30 / 15 = 39.
@@ -50,9 +50,9 @@ Partial Public Class AddinModule
 				EndUnit = EndUnit + Int(EndDate.Minute / unit + 1)
 			End If
 
-			FNameString = Mid(FNameString, StartUnit, EndUnit - StartUnit)
+			freeBusySlots = Mid(freeBusySlots, StartUnit, EndUnit - StartUnit)
 
-			isBusy = InStr(1, FNameString, "1", CompareMethod.Text) > 0
+			isBusy = InStr(1, freeBusySlots, "1", CompareMethod.Text) > 0
 			returnvalue = Not isBusy
 		Catch ex As System.Exception
 			unableToGetFreeBusy = True
@@ -151,7 +151,7 @@ Partial Public Class AddinModule
 	''' skips straight to that offer.
 	''' </summary>
 	Public Sub findRecurringRoom(ByVal Appt As AppointmentItem, ByVal a_roomsToCheck() As String, ByVal isResource As Boolean)
-		Dim oOutRef As Redemption.RDOAppointmentItem = Nothing
+		Dim oOccurrence As Redemption.RDOAppointmentItem = Nothing
 		Dim oPattern As Redemption.RDORecurrencePattern = Nothing
 		Dim oRecipient As Recipient = Nothing
 		Dim hashRecipients As New Hashtable
@@ -190,14 +190,14 @@ Partial Public Class AddinModule
 				oRecipient.Resolve()
 
 				For occurences As Integer = 1 To numberofoccurences
-					release(oOutRef)
-					oOutRef = oPattern.GetOccurence(occurences)
+					release(oOccurrence)
+					oOccurrence = oPattern.GetOccurence(occurences)
 
-					dialog.LabelDateCheck.Text = "Checking: " & FormatDateTime(oOutRef.Start, vbShortDate) &
-						" to " & FormatDateTime(oOutRef.End, vbShortDate)
+					dialog.LabelDateCheck.Text = "Checking: " & FormatDateTime(oOccurrence.Start, vbShortDate) &
+						" to " & FormatDateTime(oOccurrence.End, vbShortDate)
 
 
-					If isInviteeFree(oRecipient, oOutRef.Start, oOutRef.End, unableToGetFreeBusy) Then
+					If isInviteeFree(oRecipient, oOccurrence.Start, oOccurrence.End, unableToGetFreeBusy) Then
 						dialog.LabelBusyStatus.Text = "Free"
 						dialog.BackColor = Color.LightCyan
 					Else
@@ -246,7 +246,7 @@ Partial Public Class AddinModule
 			MsgBox("BAM!!! Error trying To find a room!" & vbCrLf & vbCrLf & ex.Message)
 		Finally
 			dialog.ButtonClose.Enabled = True
-			release(oOutRef)
+			release(oOccurrence)
 			release(oPattern)
 			release(oRecipient)
 			dialog = Nothing
@@ -259,14 +259,14 @@ Partial Public Class AddinModule
 	Private Sub findRoomForEachOccurenceComplex(ByVal outlookAppointment As AppointmentItem, ByVal isResource As Boolean, ByVal formProgress As FormStatus, ByVal a_roomsToCheck() As String)
 		Dim oSession As Redemption.RDOSession = Nothing
 		Dim oNS As Outlook.NameSpace = Nothing
-		Dim objs As Object = Nothing
+		Dim oRDO As Object = Nothing
 		Dim oAppointment As Redemption.RDOAppointmentItem = Nothing
-		Dim oOutRef As Redemption.RDOAppointmentItem = Nothing
+		Dim oOccurrence As Redemption.RDOAppointmentItem = Nothing
 		Dim oPattern As Redemption.RDORecurrencePattern = Nothing
 		Dim oRecipient As Outlook.Recipient = Nothing
 		Dim oInstances As AppointmentItem = Nothing
 		Dim lastAppt As AppointmentItem = Nothing
-		Dim foundRoom As String = ""
+		Dim originalLocation As String = ""
 		Try
 			Dim unableToGetFreeBusy As Boolean = False
 			' Saving first gives the item an organizer and store identity before Redemption
@@ -290,18 +290,18 @@ Partial Public Class AddinModule
 				'while editing, then reopen with your rdo object to update.
 
 				With outlookAppointment
-					foundRoom = .Location
+					originalLocation = .Location
 					.Save()
 					If .Location = "" Then
 						.Location = " "
 					End If
-					objs = oSession.GetRDOObjectFromOutlookObject(outlookAppointment, True)
+					oRDO = oSession.GetRDOObjectFromOutlookObject(outlookAppointment, True)
 				End With
 
-				If TypeOf objs Is Redemption.RDOMail Then
-					oAppointment = objs
+				If TypeOf oRDO Is Redemption.RDOMail Then
+					oAppointment = oRDO
 				Else
-					oAppointment = objs
+					oAppointment = oRDO
 				End If
 			Catch ex As System.Exception
 				MsgBox("BAM!!! obtaining oRDO" & vbCrLf & vbCrLf & ex.Message)
@@ -321,7 +321,7 @@ Partial Public Class AddinModule
 			Dim totalOccurrences As Integer = oPattern.Occurrences
 			For occurences As Integer = 1 To oPattern.Occurrences
 				Try
-					oOutRef = oPattern.GetOccurence(occurences)
+					oOccurrence = oPattern.GetOccurence(occurences)
 
 				Catch ex As System.Exception
 					MsgBox("Error trying to obtain occurence " & occurences & " of " & oPattern.Occurrences)
@@ -331,22 +331,22 @@ Partial Public Class AddinModule
 				' Each occurrence starts as unavailable and is overwritten only when a room is
 				' found. Keys are start times as strings, so the report is sorted as text, not by
 				' date.
-				availableRooms(CStr(oOutRef.Start)) = "!!! room not available !!!"
+				availableRooms(CStr(oOccurrence.Start)) = "!!! room not available !!!"
 
 				Try
 
-					oInstances = getMeetingOccurrence(outlookAppointment, String.Format(oOutRef.Start, "mm/dd/yy"))
+					oInstances = getMeetingOccurrence(outlookAppointment, String.Format(oOccurrence.Start, "mm/dd/yy"))
 
 					If oInstances Is Nothing Then
 						MsgBox("oInstances is nothing!")
 					Else
 						With oInstances
-							formProgress.LabelDateCheck.Text = "Checking: " & FormatDateTime(oOutRef.Start, vbShortDate) &
-						" to " & FormatDateTime(oOutRef.End, vbShortDate)
+							formProgress.LabelDateCheck.Text = "Checking: " & FormatDateTime(oOccurrence.Start, vbShortDate) &
+						" to " & FormatDateTime(oOccurrence.End, vbShortDate)
 							formProgress.Refresh()
 
 							If .Location = " " Then
-								.Location = foundRoom
+								.Location = originalLocation
 							End If
 
 							Dim i As Integer = 1
@@ -359,8 +359,8 @@ Partial Public Class AddinModule
 								If isResource Then
 									oRecipient.Type = OlMeetingRecipientType.olResource
 								End If
-								If isInviteeFree(oRecipient, oOutRef.Start, oOutRef.End, unableToGetFreeBusy) Then
-									availableRooms(CStr(oOutRef.Start)) = oRecipient.Name
+								If isInviteeFree(oRecipient, oOccurrence.Start, oOccurrence.End, unableToGetFreeBusy) Then
+									availableRooms(CStr(oOccurrence.Start)) = oRecipient.Name
 									roomFound = True
 									If .Location = "" Then
 										.Location = oRecipient.Name
@@ -413,11 +413,10 @@ Partial Public Class AddinModule
 			Next
 
 			If availableRooms.Keys.Count > 0 Then
-				Dim columnKeys As ICollection = availableRooms.Keys
-				Dim icolumnKey As String
+				Dim startKey As String
 				Dim displayValues As String = ""
-				For Each icolumnKey In columnKeys
-					displayValues = displayValues & icolumnKey & " : " & availableRooms(icolumnKey) & vbCrLf
+				For Each startKey In availableRooms.Keys
+					displayValues = displayValues & startKey & " : " & availableRooms(startKey) & vbCrLf
 				Next
 				MsgBox("Conference room assignments:" & vbCrLf & vbCrLf & displayValues,
 					   , "CalmeDor Room Assignments")
@@ -428,10 +427,10 @@ Partial Public Class AddinModule
 		Finally
 
 			release(oInstances)
-			release(oOutRef)
+			release(oOccurrence)
 			release(oRecipient)
 			release(oPattern)
-			release(objs)
+			release(oRDO)
 			release(oAppointment)
 			release(oNS)
 			release(oSession)

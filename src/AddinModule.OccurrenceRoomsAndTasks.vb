@@ -81,7 +81,7 @@ Partial Public Class AddinModule
 
             Dim MeetingInstances As New SortedList()
 
-            Dim oRDOInstance As Integer
+            Dim occurrenceNumber As Integer
 
             Try
                 oRDOPattern = oRDOAppointment.GetRecurrencePattern()
@@ -90,13 +90,13 @@ Partial Public Class AddinModule
             End Try
 
             ' Occurrences are numbered from 1, matching the index GetOccurence takes.
-            For oRDOInstance = 1 To oRDOPattern.Occurrences
+            For occurrenceNumber = 1 To oRDOPattern.Occurrences
 
                 Try
                     release(oRDOAppointmentInstance)
-                    oRDOAppointmentInstance = oRDOPattern.GetOccurence(oRDOInstance)
+                    oRDOAppointmentInstance = oRDOPattern.GetOccurence(occurrenceNumber)
                 Catch z As Exception
-                    MsgBox("Error trying to obtain occurence " & oRDOInstance & " of " & oRDOPattern.Occurrences)
+                    MsgBox("Error trying to obtain occurence " & occurrenceNumber & " of " & oRDOPattern.Occurrences)
                     Continue For
                 End Try
 
@@ -149,11 +149,11 @@ Partial Public Class AddinModule
                                     outlookRecipient.Type = Outlook.OlMeetingRecipientType.olResource
                                 End If
 
-                                Dim freeBusySafe As Boolean
+                                Dim unableToGetFreeBusy As Boolean
 
                                 ' Only this occurrence's own start to end window is checked, not
                                 ' the whole series.
-                                If isInviteeFree(outlookRecipient, oRDOAppointmentInstance.Start, oRDOAppointmentInstance.End, freeBusySafe) = True Then
+                                If isInviteeFree(outlookRecipient, oRDOAppointmentInstance.Start, oRDOAppointmentInstance.End, unableToGetFreeBusy) = True Then
                                     MeetingInstances.Item(CStr(oRDOAppointmentInstance.Start)) = outlookRecipient.Name
                                     roomOK = True
 
@@ -198,11 +198,10 @@ Partial Public Class AddinModule
             If MeetingInstances.Keys.Count > 0 Then ' alert the user room availability results
 
                 Dim strResults As String = ""
-                Dim result As Collections.ICollection = MeetingInstances.Keys
-                Dim resulttt As String
-                For Each resulttt In result
+                Dim startKey As String
+                For Each startKey In MeetingInstances.Keys
                     ' OK, now process the string 
-                    strResults &= CStr(resulttt) & " : " & MeetingInstances.Item(resulttt) & vbCrLf
+                    strResults &= startKey & " : " & MeetingInstances.Item(startKey) & vbCrLf
 
                 Next
 
