@@ -69,8 +69,8 @@ Partial Public Class AddinModule
 
 
     Private Sub AdxRibbonButtonDuplicateMeeting_OnClick(ByVal sender As System.Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As System.Boolean) Handles AdxRibbonButtonDuplicateMeeting.OnClick
-        Dim aMeeting As Outlook.AppointmentItem = Nothing
-        Dim bMeeting As Outlook.AppointmentItem = Nothing
+        Dim sourceMeeting As Outlook.AppointmentItem = Nothing
+        Dim copyMeeting As Outlook.AppointmentItem = Nothing
         Dim tmpRec As Redemption.SafeRecipient = Nothing
         Dim tmpOutlookRec As Outlook.Recipient = Nothing
         Dim SafeAppt As Redemption.SafeAppointmentItem = Nothing
@@ -80,25 +80,25 @@ Partial Public Class AddinModule
             ' Only appointments are copied; any other item in the inspector leaves the handler
             ' with no effect.
             If TypeName(OutlookApp.ActiveInspector.CurrentItem) = "AppointmentItem" Then
-                aMeeting = OutlookApp.ActiveInspector.CurrentItem
-                bMeeting = OutlookApp.CreateItem(Outlook.OlItemType.olAppointmentItem)
+                sourceMeeting = OutlookApp.ActiveInspector.CurrentItem
+                copyMeeting = OutlookApp.CreateItem(Outlook.OlItemType.olAppointmentItem)
                 ' Recipients are read through the Redemption wrapper of the source item, while the
                 ' copy is built with the Outlook object model.
                 SafeAppt = New Redemption.SafeAppointmentItem
                 SafeAppt.AuthKey = "YOUR_REDEMPTION_AUTH_KEY"
-                SafeAppt.Item = aMeeting
-                With bMeeting
-                    .MeetingStatus = aMeeting.MeetingStatus
+                SafeAppt.Item = sourceMeeting
+                With copyMeeting
+                    .MeetingStatus = sourceMeeting.MeetingStatus
                     ' The prefix lets the copy be told apart from the source in the calendar.
-                    .Subject = "<COPY>" & aMeeting.Subject
-                    .Location = aMeeting.Location
-                    .Start = aMeeting.Start
+                    .Subject = "<COPY>" & sourceMeeting.Subject
+                    .Location = sourceMeeting.Location
+                    .Start = sourceMeeting.Start
                     ' Start is set before Duration, so the end time follows from the copied
                     ' duration.
-                    .Duration = aMeeting.Duration
-                    .Body = aMeeting.Body
-                    .BusyStatus = aMeeting.BusyStatus
-                    .ResponseRequested = aMeeting.ResponseRequested
+                    .Duration = sourceMeeting.Duration
+                    .Body = sourceMeeting.Body
+                    .BusyStatus = sourceMeeting.BusyStatus
+                    .ResponseRequested = sourceMeeting.ResponseRequested
 
 
                     ''FOR EACH RECIP.....
@@ -106,20 +106,20 @@ Partial Public Class AddinModule
 
                         ' Each recipient is re-added by address, and its Type is copied so
                         ' required, optional and resource roles are kept.
-                        tmpOutlookRec = bMeeting.Recipients.Add(tmpRec.AddressEntry.Address)
+                        tmpOutlookRec = copyMeeting.Recipients.Add(tmpRec.AddressEntry.Address)
                         tmpOutlookRec.Type = tmpRec.Type
                         release(tmpOutlookRec)
                         release(tmpRec)
 
                     Next
 
-                    .Categories = aMeeting.Categories
+                    .Categories = sourceMeeting.Categories
                     ' Forced after the copy, so the duplicate is always a meeting request whatever
                     ' the source status was.
                     .MeetingStatus = Outlook.OlMeetingStatus.olMeeting
                     .Display()
                     ' Recurrence is never copied; only a warning is shown.
-                    If aMeeting.IsRecurring Then
+                    If sourceMeeting.IsRecurring Then
                         MsgBox("The original meeting was recurring. The duplicate meeting's recurrence must be set manually")
                     End If
                 End With
@@ -133,8 +133,8 @@ Partial Public Class AddinModule
             release(tmpRec)
             release(tmpOutlookRec)
             release(SafeAppt)
-            release(bMeeting)
-            release(aMeeting)
+            release(copyMeeting)
+            release(sourceMeeting)
 
         End Try
     End Sub
@@ -144,13 +144,13 @@ Partial Public Class AddinModule
         Dim oDoc As Word.Document = Nothing
 
         Dim fullFileName As String
-        Dim windowTitle As String
+        Dim docName As String
 
         Try
             oDoc = WordApp.ActiveDocument
             ' Name and path are read before Close, because the document object is no longer usable
             ' afterwards.
-            windowTitle = oDoc.Name
+            docName = oDoc.Name
             fullFileName = oDoc.FullName
 
 
@@ -160,7 +160,7 @@ Partial Public Class AddinModule
                 oDoc.Close(False)
                 System.IO.File.Delete(fullFileName)
                 ' The recent-files list is matched by file name, not by full path.
-                File_RemoveRecentDoc(windowTitle)
+                File_RemoveRecentDoc(docName)
             End If
 
 
@@ -177,16 +177,16 @@ Partial Public Class AddinModule
 
 
     ''' <summary>
-    ''' Deletes every recent-file entry whose name equals a_f, case-insensitively, and returns True
-    ''' if at least one matched.
+    ''' Deletes every recent-file entry whose name equals a_fileName, case-insensitively, and returns
+    ''' True if at least one matched.
     ''' </summary>
-    Public Function File_RemoveRecentDoc(ByVal a_f As String) As Boolean
+    Public Function File_RemoveRecentDoc(ByVal a_fileName As String) As Boolean
         Dim i As Integer
         Dim result As Boolean = False
 
         ' From the last entry back, so a deletion does not shift the entries still to be read.
         For i = WordApp.RecentFiles.Count To 1 Step -1
-            If WordApp.RecentFiles(i).Name = a_f Then
+            If WordApp.RecentFiles(i).Name = a_fileName Then
                 WordApp.RecentFiles(i).Delete()
                 result = True
             End If
@@ -282,16 +282,16 @@ Partial Public Class AddinModule
         Dim accepted As Boolean = False
         ' The local path is taken before SaveAs2 changes FullName, so the local file can be
         ' reopened after check-in.
-        Dim docURL As String = wDoc.FullName
+        Dim localPath As String = wDoc.FullName
         wapp.StatusBar = "Saving to SharePoint. Standby ..."
         Dim docName As String = wDoc.Name
 
         ' Only spaces in the name are escaped; other characters go into the address as they are.
-        Dim spp As String = "https://portal.example/msc/PMO/ProjectDocuments/PMO578.02/03%20Execute/,DanaInfo=communities.example,SSL+" & Replace(docName, " ", "%20")
+        Dim sharePointUrl As String = "https://portal.example/msc/PMO/ProjectDocuments/PMO578.02/03%20Execute/,DanaInfo=communities.example,SSL+" & Replace(docName, " ", "%20")
 
         Try
-            If wapp.Documents.CanCheckOut(spp) Then
-                wapp.Documents.CheckOut(spp)
+            If wapp.Documents.CanCheckOut(sharePointUrl) Then
+                wapp.Documents.CheckOut(sharePointUrl)
             End If
         Catch ex As System.Exception
             MsgBox(ex.Message)
@@ -300,7 +300,7 @@ Partial Public Class AddinModule
         ' The local file is saved first, so it holds the same content as the server copy.
         wDoc.Save()
         Try
-            wDoc.SaveAs2(FileName:=spp, CompatibilityMode:=15)
+            wDoc.SaveAs2(FileName:=sharePointUrl, CompatibilityMode:=15)
         Catch ex As System.Exception
             MsgBox(ex.Message)
         End Try
@@ -310,7 +310,7 @@ Partial Public Class AddinModule
         If wapp.ActiveDocument.CanCheckin Then
             wapp.ActiveDocument.CheckInWithVersion(True)
             ' Reopens the local copy so editing continues on the local file.
-            wapp.Documents.Open(FileName:=docURL)
+            wapp.Documents.Open(FileName:=localPath)
             accepted = True
         End If
 
@@ -353,10 +353,10 @@ Partial Public Class AddinModule
             oAppointmentItem = OutlookApp.ActiveInspector.CurrentItem
             ' Formats the start as day, short month and two-digit year, for example "3 Feb"
             ' followed by the year's last two digits.
-            Dim subject As String = Format(oAppointmentItem.Start, "d MMM yy")
-            Dim appSTART As String = oAppointmentItem.EntryID
+            Dim apptStart As String = Format(oAppointmentItem.Start, "d MMM yy")
+            Dim entryID As String = oAppointmentItem.EntryID
 
-            attachAgendatoAppt(OutlookApp, oAppointmentItem, True, "", subject, False)
+            attachAgendatoAppt(OutlookApp, oAppointmentItem, True, "", apptStart, False)
 
         Catch ex As System.Exception
             'do nothing
