@@ -22,7 +22,7 @@ Partial Public Class AddinModule
     ''' instead of a summary.
     ''' </summary>
     Public Sub meetingSummary(ByVal oOutlookApp As Outlook._Application)
-        Dim sAns As String
+        Dim sItemLine As String
         Dim mapiSession As Redemption.RDOSession = Nothing
         Dim mapiFolder As Redemption.RDOFolder = Nothing
         Dim oItems As Outlook.Items = Nothing
@@ -32,13 +32,13 @@ Partial Public Class AddinModule
         Dim forwardNumber As Integer = 7
         Dim beginDate As Date = Today
         Dim endDate As Date = Today
-        Dim iCategoryDateCount As Integer
+        Dim iCategory As Integer
         ' Keys are category names and each value is the text built up for that category. Reading a
         ' missing key gives Nothing, which & treats as empty, so no key needs creating first. The
         ' leading spaces in " All" and "  Uncategorized" sort those groups ahead of real category
         ' names. The Trim when printing removes the spaces again.
-        Dim mt As System.Collections.SortedList = New System.Collections.SortedList
-        Dim sTextFilter As String = ""
+        Dim categoryText As System.Collections.SortedList = New System.Collections.SortedList
+        Dim sSummary As String = ""
 
         Try
 
@@ -75,7 +75,7 @@ Partial Public Class AddinModule
                 ' new meeting notice then the meeting title Was 'Weekly Meeting', they send on Thursday it
                 ' would arrive with the name 'FW: Weekly Meeting'. The pevious code ended up reporting 
                 ' the meeting on both the next Thursday and Monday.
-                sAns = Replace(mapiObj.Subject, "FW: ", "", , , CompareMethod.Text)
+                sItemLine = Replace(mapiObj.Subject, "FW: ", "", , , CompareMethod.Text)
                 ' Any failure while reading an item's dates skips only that item. The loop goes
                 ' on, and nothing of that item is added to the groups.
                 Try
@@ -83,27 +83,27 @@ Partial Public Class AddinModule
                     ' Meetings that ended before today show only their day. Current and upcoming
                     ' ones show a time range, or [All Day].
                     If mapiObj.End < Today Then
-                        sAns = CType(mapiObj.Start, Date).ToString("ddd d MMM") + " " + sAns
+                        sItemLine = CType(mapiObj.Start, Date).ToString("ddd d MMM") + " " + sItemLine
                     Else
                         If mapiObj.AllDayEvent Then
-                            sAns = CType(mapiObj.Start, Date).ToString("ddd d MMM") + " [All Day] " + sAns
+                            sItemLine = CType(mapiObj.Start, Date).ToString("ddd d MMM") + " [All Day] " + sItemLine
                         Else
-                            sAns = CType(mapiObj.Start, Date).ToString("ddd d MMM h:mmtt") + " to " + CType(mapiObj.End, Date).ToString("h:mmtt") + " " + sAns
+                            sItemLine = CType(mapiObj.Start, Date).ToString("ddd d MMM h:mmtt") + " to " + CType(mapiObj.End, Date).ToString("h:mmtt") + " " + sItemLine
                         End If
                     End If
                     If Len(mapiObj.Categories) > 0 Then
                         ' Outlook keeps categories as one string joined by ", ", so a name
                         ' containing that pair would be split apart.
-                        Dim s1 = Split(mapiObj.Categories, ", ")
-                        For iCategoryDateCount = LBound(s1) To UBound(s1)
+                        Dim categoryNames = Split(mapiObj.Categories, ", ")
+                        For iCategory = LBound(categoryNames) To UBound(categoryNames)
                             ' A meeting with several categories is listed under each of them, and
                             ' again under All.
-                            mt(s1(iCategoryDateCount)) = mt(s1(iCategoryDateCount)) & sAns & vbCrLf
+                            categoryText(categoryNames(iCategory)) = categoryText(categoryNames(iCategory)) & sItemLine & vbCrLf
                         Next
                     Else
-                        mt("  Uncategorized") = mt("  Uncategorized") & sAns & vbCrLf
+                        categoryText("  Uncategorized") = categoryText("  Uncategorized") & sItemLine & vbCrLf
                     End If
-                    mt(" All") = mt(" All") & sAns & vbCrLf
+                    categoryText(" All") = categoryText(" All") & sItemLine & vbCrLf
                     ' This catches appoint items with wierd dates.
                 Catch exept As Exception
                     If DEBUG Then MsgBox("Hmmm" & vbCrLf & "Start: " & mapiObj.Start & ", End: " & mapiObj.End)
@@ -126,13 +126,13 @@ Partial Public Class AddinModule
         End Try
 
         Dim sKey As String = ""
-        For Each sKey In mt.Keys
-            sTextFilter &= Trim(sKey) & vbCrLf & "**************************" & vbCrLf & mt(sKey) & vbCrLf
+        For Each sKey In categoryText.Keys
+            sSummary &= Trim(sKey) & vbCrLf & "**************************" & vbCrLf & categoryText(sKey) & vbCrLf
         Next
         ' An empty list means no item in the window was added to any group.
-        If Len(sTextFilter) > 0 Then
-            Clipboard.SetText(sTextFilter)
-            MsgBox("This meeting summary by category has been copied to the clipboard" & vbCrLf & vbCrLf & sTextFilter, , "CalmeDor - Meetings that start from " & beginDate.ToString("ddd d MMM") & " to " & endDate.ToString("ddd d MMM"))
+        If Len(sSummary) > 0 Then
+            Clipboard.SetText(sSummary)
+            MsgBox("This meeting summary by category has been copied to the clipboard" & vbCrLf & vbCrLf & sSummary, , "CalmeDor - Meetings that start from " & beginDate.ToString("ddd d MMM") & " to " & endDate.ToString("ddd d MMM"))
         Else
             MsgBox("There weren't any meetings in this window", , "CalmeDor - Meetings that start from " & beginDate.ToString("ddd d MMM") & " to " & endDate.ToString("ddd d MMM"))
         End If
@@ -144,7 +144,7 @@ Partial Public Class AddinModule
     ''' Restrict filter and are then checked again against the window.
     ''' </summary>
     Public Sub meetingSummaryOrig(ByVal oOutlookApp As Outlook._Application)
-        Dim sAns As String
+        Dim sItemLine As String
         Dim oSession As Object = Nothing
         Dim oDefaultFolder As Outlook.Folder = Nothing
         Dim oItems As Outlook.Items = Nothing
@@ -154,9 +154,9 @@ Partial Public Class AddinModule
         Dim forwardNumber As Integer = 7
         Dim beginDate As Date = Today
         Dim endDate As Date = Today
-        Dim iCategoryDateCount As Integer
-        Dim mt As System.Collections.SortedList = New System.Collections.SortedList
-        Dim sTextFilter As String = ""
+        Dim iCategory As Integer
+        Dim categoryText As System.Collections.SortedList = New System.Collections.SortedList
+        Dim sSummary As String = ""
 
         Try
 
@@ -192,24 +192,24 @@ Partial Public Class AddinModule
                     ' new meeting notice then the meeting title Was 'Weekly Meeting', they send on Thursday it
                     ' would arrive with the name 'FW: Weekly Meeting'. The pevious code ended up reporting 
                     ' the meeting on both the next Thursday and Monday.
-                    sAns = Replace(oAppt.Subject, "FW: ", "", , , CompareMethod.Text)
+                    sItemLine = Replace(oAppt.Subject, "FW: ", "", , , CompareMethod.Text)
                     Try
 
                         If oAppt.End < Today Then
-                            sAns = CType(oAppt.Start, Date).ToString("ddd d MMM") + " " + sAns
+                            sItemLine = CType(oAppt.Start, Date).ToString("ddd d MMM") + " " + sItemLine
                         Else
-                            sAns = CType(oAppt.Start, Date).ToString("ddd d MMM h:mmtt") + " to " + CType(oAppt.End, Date).ToString("h:mmtt") + " " + sAns
+                            sItemLine = CType(oAppt.Start, Date).ToString("ddd d MMM h:mmtt") + " to " + CType(oAppt.End, Date).ToString("h:mmtt") + " " + sItemLine
                         End If
                         If Len(oAppt.Categories) > 0 Then
-                            Dim s1 = Split(oAppt.Categories, ", ")
-                            For iCategoryDateCount = LBound(s1) To UBound(s1)
-                                mt(s1(iCategoryDateCount)) = mt(s1(iCategoryDateCount)) & sAns & vbCrLf
+                            Dim categoryNames = Split(oAppt.Categories, ", ")
+                            For iCategory = LBound(categoryNames) To UBound(categoryNames)
+                                categoryText(categoryNames(iCategory)) = categoryText(categoryNames(iCategory)) & sItemLine & vbCrLf
                             Next
 
                         Else
-                            mt("  Uncategorized") = mt("  Uncategorized") & sAns & vbCrLf
+                            categoryText("  Uncategorized") = categoryText("  Uncategorized") & sItemLine & vbCrLf
                         End If
-                        mt(" All") = mt(" All") & sAns & vbCrLf
+                        categoryText(" All") = categoryText(" All") & sItemLine & vbCrLf
                         ' This catches appoint items with wierd dates.
                     Catch exept As Exception
                         If DEBUG Then MsgBox("Hmmm" & vbCrLf & "Start: " & oAppt.Start & ", End: " & oAppt.End)
@@ -234,12 +234,12 @@ Partial Public Class AddinModule
         End Try
 
         Dim sKey As String = ""
-        For Each sKey In mt.Keys
-            sTextFilter &= Trim(sKey) & vbCrLf & "**************************" & vbCrLf & mt(sKey) & vbCrLf
+        For Each sKey In categoryText.Keys
+            sSummary &= Trim(sKey) & vbCrLf & "**************************" & vbCrLf & categoryText(sKey) & vbCrLf
         Next
-        If Len(sTextFilter) > 0 Then
-            Clipboard.SetText(sTextFilter)
-            MsgBox("This meeting summary by category has been copied to the clipboard" & vbCrLf & vbCrLf & sTextFilter, , "CalmeDor - Meetings that start from " & beginDate.ToString("ddd d MMM") & " to " & endDate.ToString("ddd d MMM"))
+        If Len(sSummary) > 0 Then
+            Clipboard.SetText(sSummary)
+            MsgBox("This meeting summary by category has been copied to the clipboard" & vbCrLf & vbCrLf & sSummary, , "CalmeDor - Meetings that start from " & beginDate.ToString("ddd d MMM") & " to " & endDate.ToString("ddd d MMM"))
         Else
             MsgBox("There weren't any meetings in this window", , "CalmeDor - Meetings that start from " & beginDate.ToString("ddd d MMM") & " to " & endDate.ToString("ddd d MMM"))
         End If
