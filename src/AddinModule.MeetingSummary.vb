@@ -196,9 +196,9 @@ Partial Public Class AddinModule
                     Try
 
                         If oAppt.End < Today Then
-                            sItemLine = CType(oAppt.Start, Date).ToString("ddd d MMM") + " " + sItemLine
+                            sItemLine = oAppt.Start.ToString("ddd d MMM") + " " + sItemLine
                         Else
-                            sItemLine = CType(oAppt.Start, Date).ToString("ddd d MMM h:mmtt") + " to " + CType(oAppt.End, Date).ToString("h:mmtt") + " " + sItemLine
+                            sItemLine = oAppt.Start.ToString("ddd d MMM h:mmtt") + " to " + oAppt.End.ToString("h:mmtt") + " " + sItemLine
                         End If
                         If Len(oAppt.Categories) > 0 Then
                             Dim categoryNames = Split(oAppt.Categories, ", ")
