@@ -25,7 +25,7 @@ Partial Public Class AddinModule
 
         Dim msg As Object = Nothing
         Dim msgtext As String
-        Dim deptfound As Boolean
+        Dim missingAttachment As Boolean
         Try
             ' The message is the item being sent, which need not be the active inspector's item
             ' (an inline reply, or a send while another window has the focus).
@@ -33,31 +33,31 @@ Partial Public Class AddinModule
             msgtext = replytext(msg)
 
             If DEBUG Then
-                Dim test As New FormDebug("Full Body", msg.htmlbody, "Search Text", msgtext)
-                test.Show()
+                Dim debugForm As New FormDebug("Full Body", msg.htmlbody, "Search Text", msgtext)
+                debugForm.Show()
             End If
 
             ' The match is case-insensitive and on a substring, so "attached" and "Attachment"
             ' match too. When HTMLBody is used, markup inside the body is searched as well.
             If InStr(1, msgtext, "attach", CompareMethod.Text) > 0 Then
                 'hey it's like the word attach, is there an attachment
-                deptfound = True
+                missingAttachment = True
                 If msg.Attachments.Count = 0 Then
-                    deptfound = True
+                    missingAttachment = True
 
                 Else
                     For Each att As Object In msg.Attachments
                         ' Only an attachment over 5200 bytes clears the warning. Smaller ones are
                         ' treated as if there were no attachment.
                         If att.Size > 5200 Then 'greater than 5k, real attachment
-                            deptfound = False
+                            missingAttachment = False
                             Exit For
                         End If
                     Next
                 End If
 
 
-                If deptfound = True Then
+                If missingAttachment = True Then
                     'word is in the message but no attachment
 
                     Dim response As MsgBoxResult 'response from cancel
@@ -83,7 +83,7 @@ Partial Public Class AddinModule
                     End If
 
 
-                End If ' end deptfound
+                End If ' end missingAttachment
 
 
             End If
