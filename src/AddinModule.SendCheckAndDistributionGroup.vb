@@ -261,25 +261,25 @@ Public Class DistributionGroup
     Private Function parseSetting() As Boolean
         'splits the settingValue
         'return value is used to know whether this was successful
-        Dim remove As Boolean = False
+        Dim parsed As Boolean = False
         Try
             If InStr(_settingValue, delimiter) = 0 Then
                 'not present
                 groupName = "[empty]"
                 groupValue = ""
-                remove = True
+                parsed = True
             Else
                 Dim pieces() As String
                 pieces = Split(_settingValue, delimiter)
                 groupName = pieces(0)
                 groupValue = pieces(1)
 
-                remove = True
+                parsed = True
             End If
         Catch ex As Exception
             'something went wrong
         Finally
-            parseSetting = remove
+            parseSetting = parsed
         End Try
     End Function
 
