@@ -31,8 +31,8 @@ Partial Class FormDistributionGroup
         Me.TextBoxInvitees = New System.Windows.Forms.TextBox()
         Me.LabelApptInvitees = New System.Windows.Forms.Label()
         Me.LabelInviteeLabel = New System.Windows.Forms.Label()
-        Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
-        Me.ToolStripStatusLabel3 = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.StatusStripByline = New System.Windows.Forms.StatusStrip()
+        Me.ToolStripStatusLabelByline = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ButtonEdit = New System.Windows.Forms.Button()
         Me.LabelGroupConfiguration = New System.Windows.Forms.Label()
         Me.TextBoxCurrentInvitees = New System.Windows.Forms.TextBox()
@@ -41,7 +41,7 @@ Partial Class FormDistributionGroup
         Me.ButtonSetAsDefault = New System.Windows.Forms.Button()
         Me.LabelDefault = New System.Windows.Forms.Label()
         Me.LabelDefaultValue = New System.Windows.Forms.Label()
-        Me.StatusStrip1.SuspendLayout()
+        Me.StatusStripByline.SuspendLayout()
         Me.SuspendLayout()
         '
         'lbxOptions
@@ -127,22 +127,22 @@ Partial Class FormDistributionGroup
         Me.LabelInviteeLabel.TabIndex = 8
         Me.LabelInviteeLabel.Text = "Invitees In Appointment"
         '
-        'StatusStrip1
+        'StatusStripByline
         '
-        Me.StatusStrip1.ImageScalingSize = New System.Drawing.Size(24, 24)
-        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripStatusLabel3})
-        Me.StatusStrip1.Location = New System.Drawing.Point(0, 620)
-        Me.StatusStrip1.MaximumSize = New System.Drawing.Size(0, 70)
-        Me.StatusStrip1.Name = "StatusStrip1"
-        Me.StatusStrip1.Size = New System.Drawing.Size(529, 30)
-        Me.StatusStrip1.TabIndex = 9
-        Me.StatusStrip1.Text = "StatusStrip1"
+        Me.StatusStripByline.ImageScalingSize = New System.Drawing.Size(24, 24)
+        Me.StatusStripByline.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripStatusLabelByline})
+        Me.StatusStripByline.Location = New System.Drawing.Point(0, 620)
+        Me.StatusStripByline.MaximumSize = New System.Drawing.Size(0, 70)
+        Me.StatusStripByline.Name = "StatusStripByline"
+        Me.StatusStripByline.Size = New System.Drawing.Size(529, 30)
+        Me.StatusStripByline.TabIndex = 9
+        Me.StatusStripByline.Text = "StatusStrip1"
         '
-        'ToolStripStatusLabel3
+        'ToolStripStatusLabelByline
         '
-        Me.ToolStripStatusLabel3.Name = "ToolStripStatusLabel3"
-        Me.ToolStripStatusLabel3.Size = New System.Drawing.Size(238, 25)
-        Me.ToolStripStatusLabel3.Text = "CalmeDor by Jordan Pike"
+        Me.ToolStripStatusLabelByline.Name = "ToolStripStatusLabelByline"
+        Me.ToolStripStatusLabelByline.Size = New System.Drawing.Size(238, 25)
+        Me.ToolStripStatusLabelByline.Text = "CalmeDor by Jordan Pike"
         '
         'ButtonEdit
         '
@@ -235,7 +235,7 @@ Partial Class FormDistributionGroup
         Me.Controls.Add(Me.TextBoxCurrentInvitees)
         Me.Controls.Add(Me.LabelGroupConfiguration)
         Me.Controls.Add(Me.ButtonEdit)
-        Me.Controls.Add(Me.StatusStrip1)
+        Me.Controls.Add(Me.StatusStripByline)
         Me.Controls.Add(Me.LabelInviteeLabel)
         Me.Controls.Add(Me.LabelApptInvitees)
         Me.Controls.Add(Me.TextBoxInvitees)
@@ -247,8 +247,8 @@ Partial Class FormDistributionGroup
         Me.Controls.Add(Me.lbxOptions)
         Me.Name = "FormDistributionGroup"
         Me.Text = "CalmeDor - Edit Invite Groups"
-        Me.StatusStrip1.ResumeLayout(False)
-        Me.StatusStrip1.PerformLayout()
+        Me.StatusStripByline.ResumeLayout(False)
+        Me.StatusStripByline.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -262,8 +262,8 @@ Partial Class FormDistributionGroup
     Friend WithEvents TextBoxInvitees As System.Windows.Forms.TextBox
     Friend WithEvents LabelApptInvitees As System.Windows.Forms.Label
     Friend WithEvents LabelInviteeLabel As System.Windows.Forms.Label
-    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
-    Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusStripByline As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabelByline As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ButtonEdit As System.Windows.Forms.Button
     Friend WithEvents LabelGroupConfiguration As System.Windows.Forms.Label
     Friend WithEvents TextBoxCurrentInvitees As System.Windows.Forms.TextBox

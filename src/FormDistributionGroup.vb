@@ -42,7 +42,7 @@ Public Class FormDistributionGroup
         LabelInviteGroups.Text = LabelInviteGroups.Text
 
         populateListbox()
-        ToolStripStatusLabel3.Text = "CalmeDor by Jordan Pike"
+        ToolStripStatusLabelByline.Text = "CalmeDor by Jordan Pike"
 
     End Sub
 
@@ -219,7 +219,7 @@ Public Class FormDistributionGroup
 
     Private Sub ButtonSetAsDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSetAsDefault.Click
         dg = New DistributionGroup(getDG)
-        Dim scratch As String = dg.groupName
+        Dim newDefaultName As String = dg.groupName
         ' Option Compare Text makes this comparison case-insensitive.
         If dg.resourcetype = "Team" Then
             My.Settings.defaultteam = dg.id
@@ -229,8 +229,8 @@ Public Class FormDistributionGroup
         ' Without Save, the new default would not be kept for the next session.
         My.Settings.Save()
         defaultID = dg.id
-        LabelDefaultValue.Text = scratch
-        MsgBox(scratch & " set as default " & dg.resourcetype)
+        LabelDefaultValue.Text = newDefaultName
+        MsgBox(newDefaultName & " set as default " & dg.resourcetype)
         dg = Nothing
     End Sub
 
