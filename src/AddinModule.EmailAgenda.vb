@@ -125,7 +125,7 @@ Partial Public Class AddinModule
     ' SMTP address.
     Try
 
-      rval = CreateObject("RNAMail.SafeAppointmentItem")
+      rval = CreateObject("Redemption.SafeAppointmentItem")
       rval.authkey = "YOUR_AUTH_KEY"
       rval.Item = oAppt
       bOrig = True

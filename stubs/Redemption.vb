@@ -187,7 +187,6 @@ Namespace Redemption
     End Class
 
     ''' <summary>Reads an Outlook appointment's recipients with their addresses.</summary>
-    <ProgId("RNAMail.SafeAppointmentItem")>
     Public Class SafeAppointmentItem
         Public Property AuthKey As String
         Public Property Item As Object
