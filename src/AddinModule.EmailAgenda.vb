@@ -39,8 +39,7 @@ Partial Public Class AddinModule
 
         objInsp = objItem.GetInspector
 
-        ' 4 is the Outlook value for a Word editor.
-        If objInsp.EditorType = 4 Then
+        If objInsp.EditorType = Outlook.OlEditorType.olEditorWord Then
 
           Dim docWord As OWord.Document = objInsp.WordEditor
 

@@ -245,8 +245,7 @@ Partial Public Class AddinModule
 
 
                 For Each rec As Microsoft.Office.Interop.Outlook.Recipient In appt.Recipients
-                    ' 3 is olResource in OlMeetingRecipientType.
-                    If rec.Type = 3 Then
+                    If rec.Type = Outlook.OlMeetingRecipientType.olResource Then
                         Dim resp As String = "None"
                         Select Case rec.MeetingResponseStatus
                             Case OlResponseStatus.olResponseAccepted
