@@ -326,7 +326,6 @@ Partial Public Class AddinModule
         Dim recipient As outlook.Recipient = Nothing
         Dim organizerName As String = nameFromEmail(apptItem.Organizer, True)
 
-        Dim anemail As String
         Dim j As Integer
         Dim reclist As New SortedList
         Dim reclist1 As Hashtable
@@ -340,8 +339,7 @@ Partial Public Class AddinModule
         ReDim arrRecipients(count)
         Try
             For Each key As Object In reclist1.Keys
-                anemail = nameFromEmail(key, True)
-                arrRecipients(i) = (anemail)
+                arrRecipients(i) = nameFromEmail(key, True)
                 i += 1
             Next
         Catch ex As Exception

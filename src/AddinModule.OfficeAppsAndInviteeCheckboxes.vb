@@ -159,8 +159,7 @@ Partial Public Class AddinModule
         GetOutlookApplicationObject = appOL
     End Function
     Private Function openOutlook(ByRef fOpenedByApp As Boolean) As Outlook.Application
-        Dim app As Outlook.Application = GetOutlookApplicationObject(fOpenedByApp)
-        openOutlook = app
+        openOutlook = GetOutlookApplicationObject(fOpenedByApp)
 
     End Function
 
@@ -224,8 +223,7 @@ Partial Public Class AddinModule
         End Try
         If IsNothing(wapp) Then
             Try
-                Dim appWord As New Word.Application
-                wapp = appWord
+                wapp = New Word.Application
                 a_openedByMe = True
             Catch COMException As System.Exception
                 MsgBox("CalmeDor ERROR: Unable to start Word. Verify Word is installed on this machine.")
@@ -256,7 +254,7 @@ Partial Public Class AddinModule
                 End If
 
             Catch ex As System.Exception
-                MessageBox.Show("CalmeDor Error: Unable to find appointment template '" & ex.Message.ToString & "'")
+                MessageBox.Show("CalmeDor Error: Unable to find appointment template '" & ex.Message & "'")
                 ' The chosen path is written to the settings so later runs use it.
                 template = fnOpenFile()
                 doc = a_wapp.Documents.Add(template, False, 0)
@@ -355,10 +353,9 @@ Partial Public Class AddinModule
         If Not organizer Is Nothing AndAlso recipDetail.containskey(organizer) Then
             recipDetail(organizer) = Outlook.OlResponseStatus.olResponseAccepted
         End If
-        Dim list As Object = recipDetail.Keys
         With wAPP
             ' SortedList keys come out in sorted order, so invitees appear alphabetically.
-            For Each item As Object In list
+            For Each item As Object In recipDetail.Keys
 
                 cc = .Selection.Range.ContentControls.Add(Word.WdContentControlType.wdContentControlCheckBox)
                 Try

@@ -8,10 +8,8 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 Imports Word = Microsoft.Office.Interop.Word
 Module OfficeUtils
     Friend Function shortdate(ByVal d As Date) As String
-        Dim s As String
         ' The format follows the current culture's short date pattern.
-        s = FormatDateTime(d, DateFormat.ShortDate)
-        Return s
+        Return FormatDateTime(d, DateFormat.ShortDate)
     End Function
     Friend Sub release(ByVal o As Object)
         ' Nothing is skipped. Release failures are shown to the user rather than thrown.
@@ -27,10 +25,8 @@ Module OfficeUtils
         System.Windows.Forms.Clipboard.SetText(text)
     End Sub
     Friend Function mytime() As Double
-        Dim xxxx As Double
         ' This counts seconds since midnight, so the value restarts at midnight.
-        xxxx = Microsoft.VisualBasic.DateAndTime.Timer
-        Return xxxx
+        Return Microsoft.VisualBasic.DateAndTime.Timer
     End Function
     Friend Sub SetDocumentProperty(ByVal oWordApp As Word.Application, ByVal projectproperty As String, ByVal value As Boolean)
         Dim oWDoc As Word.Document = Nothing
