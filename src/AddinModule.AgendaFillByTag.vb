@@ -25,7 +25,7 @@ Partial Public Class AddinModule
 
         startTimer()
 
-        Dim p As New Progress 'プログレスバー
+        Dim theProgress As New Progress 'プログレスバー
         Try
             wDoc = createWordDocument(wapp, a_openedByMe)
 
@@ -42,18 +42,18 @@ Partial Public Class AddinModule
                     wapp.DisplayAlerts = False
                     wapp.ScreenUpdating = False
                 End If
-                Dim b As Boolean = wapp.Visible
+                Dim visible As Boolean = wapp.Visible
                 Dim appt As Outlook.AppointmentItem = apptItem
                 Dim cc As Word.ContentControl = Nothing
                 Dim bm As String = ""
 
-                Dim apptStart As String
+                Dim startEnd As String
                 ' Compare the AM/PM designators: when start and end share one, the start drops it,
                 ' e.g. "9:00-10:00 AM"; when they differ, both keep it, e.g. "11:30 AM-1:00 PM".
                 If Format(appt.Start, "tt") <> Format(appt.End, "tt") Then
-                    apptStart = appt.Start.ToShortTimeString & "-" & appt.End.ToShortTimeString
+                    startEnd = appt.Start.ToShortTimeString & "-" & appt.End.ToShortTimeString
                 Else
-                    apptStart = Replace(Replace(appt.Start.ToShortTimeString, " AM", ""), " PM", "") & "-" & appt.End.ToShortTimeString
+                    startEnd = Replace(Replace(appt.Start.ToShortTimeString, " AM", ""), " PM", "") & "-" & appt.End.ToShortTimeString
                 End If
 
                 'create a string that holds all the needed body text to be used in code checking
@@ -88,7 +88,7 @@ Partial Public Class AddinModule
                             Case "MTG_ORGANIZER"
                                 FillBookMark(cc, wDoc, nameFromEmail(appt.Organizer, True))
                             Case "MTG_STARTEND"
-                                FillBookMark(cc, wDoc, Format(appt.Start, "d MMM") & " " & apptStart)
+                                FillBookMark(cc, wDoc, Format(appt.Start, "d MMM") & " " & startEnd)
                             Case "MTG_STARTINTIMEZONE"
                                 FillBookMark(cc, wDoc, appt.StartInStartTimeZone.ToString)
                             Case "MTG_STARTDAYOFWEEK"
@@ -149,7 +149,7 @@ Partial Public Class AddinModule
                                     Dim s As String = regexSearch(New String() {"Participant Code\s*(\S+)", "Meeting ID:\s+(\S[\d-]+)", "Meeting ID: ([0123456789 -]+)", "Meeting Number:\D*(\d+ \d+ \d+)", "\bID\D+\b([\d- ]+)", "Code\D+\b([\d- ]+)"}, bodyText, "n/a")
                                     FillBookMark(wDoc, "MTG_CODE", s)
                                 End If
-                                p.Show()
+                                theProgress.Show()
 
                             Case "MTG_PASSWORD"
                                 FillBookMark(cc, wDoc, regexSearch(New String() {"Password:\s*(\S+)"}, bodyText, "n/a"))
@@ -159,38 +159,38 @@ Partial Public Class AddinModule
                                 ' number, then international forms.
                                 FillBookMark(cc, wDoc, regexSearch(New String() {"toll.free.+((?:\+?1[-\(. ]?)?\(([0-9]{3})\)?[-. ]?([0-9]{3})[-. ]?([0-9]{4}))", "toll.free.+((?:\+?1[-\(. ]?)?\(?([0-9]{3})\)?[-. ]?([0-9]{3})[-. ]?([0-9]{4}))", "((?:\+?1[-. ]?)?\(?([0-9]{3})\)?[-. ]?([0-9]{3})[-. ]?([0-9]{4}))", "(\+(?:[0-9] ?){6,14}[0-9])", "(\+[0-9]{1,3}\.[0-9]{4,14}(?:x.+)?)"}, bodyText, "n/a"))
                             Case "MTG_ONLINELINK"
-                                Dim r As String
+                                Dim onlineLink As String
                                 Dim sLinkText As String = "Join Online Meeting"
                                 'get online meeting location
                                 If (InStr(bodyText, "webex", vbTextCompare)) Then
-                                    r = regexSearch(New String() {"(http(?:s?)\:[^\s>]+webex[^""\s]+)", "(http(?:s?)\:\/\/[^\s>]+)"}, bodyText, "n/a")
+                                    onlineLink = regexSearch(New String() {"(http(?:s?)\:[^\s>]+webex[^""\s]+)", "(http(?:s?)\:\/\/[^\s>]+)"}, bodyText, "n/a")
                                     sLinkText = "WebEx Meeting"
                                 ElseIf (InStr(bodyText, "livemeeting", vbTextCompare)) Then
-                                    r = regexSearch(New String() {"<(http(?:s?)\://{1}[^>]+livemeeting[^>]+)"}, bodyText, "n/a")
+                                    onlineLink = regexSearch(New String() {"<(http(?:s?)\://{1}[^>]+livemeeting[^>]+)"}, bodyText, "n/a")
                                     sLinkText = "Live Meeting"
                                 ElseIf (InStr(bodyText, "teamviewer", vbTextCompare)) Then
-                                    r = regexSearch(New String() {"(http(?:s?)\://{1}[^\s""']+teamviewer[^\s""']+)"}, bodyText, "n/a")
+                                    onlineLink = regexSearch(New String() {"(http(?:s?)\://{1}[^\s""']+teamviewer[^\s""']+)"}, bodyText, "n/a")
                                     sLinkText = "TeamViewer Meeting"
                                 Else
-                                    r = regexSearch(New String() {"(http(?:s?)\:\/\/[^\s>]+)"}, bodyText, "n/a")
+                                    onlineLink = regexSearch(New String() {"(http(?:s?)\:\/\/[^\s>]+)"}, bodyText, "n/a")
                                 End If
                                 ' "n/a" means no link was found, so the control gets that text
                                 ' instead of being replaced by a hyperlink.
-                                If r = "n/a" Then
-                                    FillBookMark(cc, wDoc, r)
+                                If onlineLink = "n/a" Then
+                                    FillBookMark(cc, wDoc, onlineLink)
                                 Else
                                     'delete contentcontrol, paste "JOIN ONLINE MEETING" in its place, and link.
-                                    Dim cc2 As Word.Bookmark = Nothing
-                                    Dim r2 As Word.Range = Nothing
+                                    Dim bookmark As Word.Bookmark = Nothing
+                                    Dim linkRange As Word.Range = Nothing
                                     Try
                                         cc.Temporary = True
                                         If Not cc Is Nothing Then
-                                            r2 = cc.Range
-                                            r2.Select()
+                                            linkRange = cc.Range
+                                            linkRange.Select()
                                             wapp.Selection.CopyFormat()
                                             wapp.Selection.MoveLeft(Word.WdUnits.wdCharacter, 1)
                                             cc.Delete(False)
-                                            wDoc.Hyperlinks.Add(wapp.Selection.Range, r, "", "", sLinkText)
+                                            wDoc.Hyperlinks.Add(wapp.Selection.Range, onlineLink, "", "", sLinkText)
                                         End If
                                     Catch ex As Exception
                                         ' A missing element is reported on Word's status bar
@@ -201,8 +201,8 @@ Partial Public Class AddinModule
                                         ' The release calls sit in Finally so they run whether or
                                         ' not the hyperlink step throws.
                                         release(cc)
-                                        release(r2)
-                                        release(cc2)
+                                        release(linkRange)
+                                        release(bookmark)
                                     End Try
 
                                 End If
@@ -233,7 +233,7 @@ Partial Public Class AddinModule
             If (Not a_showDoc) And (Not wapp.Visible) Then wapp.Visible = True
         Finally
             ' The progress form is hidden in Finally so it does not stay on screen after an error.
-            p.Hide() : p = Nothing
+            theProgress.Hide() : theProgress = Nothing
             setFocusWord(wapp, wDoc, Word.WdWindowState.wdWindowStateMaximize)
         End Try
 
