@@ -183,7 +183,7 @@ Partial Public Class AddinModule
                     If onlineLink = "n/a" Then
                         FillBookMark(wDoc, "MTG_ONLINELINK", onlineLink, False, False)
                     Else
-                        Dim b As word.Bookmark = Nothing
+                        Dim bookmark As word.Bookmark = Nothing
                         Dim br As word.Range = Nothing
                         Dim ctrl As word.ContentControl = Nothing
                         Try
@@ -214,7 +214,7 @@ Partial Public Class AddinModule
                             ' failed.
                             release(ctrl)
                             release(br)
-                            release(b)
+                            release(bookmark)
                         End Try
                     End If
 
@@ -247,12 +247,12 @@ Partial Public Class AddinModule
     End Function
 
     Private Function createFilenameFromAppt(ByVal a_appt As outlook.AppointmentItem)
-        Dim fname As String
+        Dim folder As String
         ' The agenda is saved under Documents\CalmeDor, named from the subject plus the start
         ' in "dMMMyy" form, with no separators.
-        fname = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\CalmeDor\"
+        folder = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\CalmeDor\"
         With a_appt
-            Return fname & MakeValidFileName(a_appt.Subject) & "_" & Format(.Start, "dMMMyy")
+            Return folder & MakeValidFileName(a_appt.Subject) & "_" & Format(.Start, "dMMMyy")
         End With
 
     End Function
@@ -295,23 +295,23 @@ Partial Public Class AddinModule
         ' any "US " prefix. "US Eastern Standard Time" gives "EST", while "GMT Standard Time"
         ' stays as it is.
         Dim shortStr As String = a_timezone
-        Dim mm As System.Collections.Hashtable
-        mm = Nothing
+        Dim abbreviations As System.Collections.Hashtable
+        abbreviations = Nothing
         ' A fresh table on each call keeps Add from failing on duplicate keys.
-        mm = New System.Collections.Hashtable
+        abbreviations = New System.Collections.Hashtable
         If Microsoft.VisualBasic.Left(a_timezone, 3) = "US " Then
             a_timezone = Microsoft.VisualBasic.Mid(a_timezone, 4)
         End If
-        mm.Add("Eastern Standard Time", "EST")
-        mm.Add("Central Standard Time", "CST")
-        mm.Add("Mountain Standard Time", "MST")
-        mm.Add("Pacific Standard Time", "PST")
-        mm.Add("Eastern Daylight Time", "EDT")
-        mm.Add("Central Daylight Time", "CDT")
-        mm.Add("Mountain Daylight Time", "MDT")
-        mm.Add("Pacific Daylight Time", "PDT")
-        If mm.ContainsKey(a_timezone) Then
-            shortStr = mm(a_timezone)
+        abbreviations.Add("Eastern Standard Time", "EST")
+        abbreviations.Add("Central Standard Time", "CST")
+        abbreviations.Add("Mountain Standard Time", "MST")
+        abbreviations.Add("Pacific Standard Time", "PST")
+        abbreviations.Add("Eastern Daylight Time", "EDT")
+        abbreviations.Add("Central Daylight Time", "CDT")
+        abbreviations.Add("Mountain Daylight Time", "MDT")
+        abbreviations.Add("Pacific Daylight Time", "PDT")
+        If abbreviations.ContainsKey(a_timezone) Then
+            shortStr = abbreviations(a_timezone)
         End If
         Return shortStr
     End Function
@@ -326,19 +326,19 @@ Partial Public Class AddinModule
         Dim recipient As outlook.Recipient = Nothing
         Dim organizerName As String = nameFromEmail(apptItem.Organizer, True)
 
-        Dim j As Integer
+        Dim numAddressees As Integer
         Dim reclist As New SortedList
-        Dim reclist1 As Hashtable
-        reclist1 = decomposeRecipients(a_apptRecipients, reclist, False, j, "", False)
+        Dim recipientTable As Hashtable
+        recipientTable = decomposeRecipients(a_apptRecipients, reclist, False, numAddressees, "", False)
         'create a somewhat sorted list of recipients to fill the document
         Dim arrRecipients() As String
         Dim i As Integer = 0
-        ' arrRecipients gets j slots, indexes 0 to j-1. It is later trimmed to the i entries
-        ' actually filled, so Array.Sort never sees empty slots.
-        count = j - 1
+        ' arrRecipients gets numAddressees slots, indexes 0 to numAddressees-1. It is later trimmed
+        ' to the i entries actually filled, so Array.Sort never sees empty slots.
+        count = numAddressees - 1
         ReDim arrRecipients(count)
         Try
-            For Each key As Object In reclist1.Keys
+            For Each key As Object In recipientTable.Keys
                 arrRecipients(i) = nameFromEmail(key, True)
                 i += 1
             Next
@@ -369,43 +369,43 @@ Partial Public Class AddinModule
             FillBookMarkCtrlBox(organizerName, reclist, a_wDoc, a_listbookmark, False)
 
             'add the editable invitee list
-            Dim b As word.ContentControl
+            Dim listCtrl As word.ContentControl
             Dim first As Boolean = True
             ' The loop ends only when getControl returns Nothing. The first editable control is
             ' filled and copied, and every later one is replaced by pasting that copy.
             Do
-                b = getControl(a_wDoc, a_editablelistbookmark)
-                If Not b Is Nothing Then
+                listCtrl = getControl(a_wDoc, a_editablelistbookmark)
+                If Not listCtrl Is Nothing Then
                     'handle any custom cells - currently only invitee lists
                     If first Then
-                        With b.range
+                        With listCtrl.range
                             .GoTo()
                         End With
                         Dim cc As word.ContentControl
-                        cc = FillControl(b, a_wDoc, b.Tag, "Invitee", invitees, "", word.WdContentControlType.wdContentControlComboBox)
+                        cc = FillControl(listCtrl, a_wDoc, listCtrl.Tag, "Invitee", invitees, "", word.WdContentControlType.wdContentControlComboBox)
                         first = False
                         cc.Copy()
                     Else
-                        b.Range.Select()
-                        b.Delete()
+                        listCtrl.Range.Select()
+                        listCtrl.Delete()
                         a_wDoc.Parent.selection.paste()
                         ' Removes the character left after the pasted control.
                         a_wDoc.Parent.selection.TypeBackspace()
                     End If
                 End If
-            Loop While Not b Is Nothing
+            Loop While Not listCtrl Is Nothing
 
             'add the non-editable invitee list
             Do
-                b = getControl(a_wDoc, a_uneditablelistbookmark)
-                If Not b Is Nothing Then
+                listCtrl = getControl(a_wDoc, a_uneditablelistbookmark)
+                If Not listCtrl Is Nothing Then
                     'handle any custom cells - currently only invitee lists
-                    FillControl(b, a_wDoc, b.Tag, "Invitee", invitees, "Choose Assignee", word.WdContentControlType.wdContentControlDropdownList)
+                    FillControl(listCtrl, a_wDoc, listCtrl.Tag, "Invitee", invitees, "Choose Assignee", word.WdContentControlType.wdContentControlDropdownList)
                 End If
-            Loop While Not b Is Nothing
+            Loop While Not listCtrl Is Nothing
         End If
 
-        ' count here is j-1, not the recipient count read at the start.
+        ' count here is numAddressees-1, not the recipient count read at the start.
         If count > 0 Then
             release(recipient)
         End If
