@@ -245,8 +245,8 @@ Partial Public Class AddinModule
             Dim c_ctrl As Microsoft.Office.Interop.Word.ContentControl = getControl(a_wDoc, a_bookmark)
 
             If Not c_ctrl Is Nothing Then
-                Dim a_bm As Microsoft.Office.Interop.Word.Range = c_ctrl.Range
-                insertDropDownList(a_bm, a_listname, a_default, ctrlList, contentControlType)
+                Dim ctrlRange As Microsoft.Office.Interop.Word.Range = c_ctrl.Range
+                insertDropDownList(ctrlRange, a_listname, a_default, ctrlList, contentControlType)
             End If
         Catch ex As Exception
 
@@ -265,8 +265,8 @@ Partial Public Class AddinModule
             c_ctrl = getControl(a_wDoc, a_bookmark)
 
             If Not c_ctrl Is Nothing Then
-                Dim a_bm As Microsoft.Office.Interop.Word.Range = c_ctrl.Range
-                insertDropDownList(c_ctrl, a_bm, a_listname, a_default, ctrlList, contentControlType)
+                Dim ctrlRange As Microsoft.Office.Interop.Word.Range = c_ctrl.Range
+                insertDropDownList(c_ctrl, ctrlRange, a_listname, a_default, ctrlList, contentControlType)
             End If
         Catch ex As Exception
 
@@ -306,11 +306,11 @@ Partial Public Class AddinModule
             ' loop so it is not listed twice.
             .DropdownListEntries.Add(a_default, a_default)
             Dim i As Integer = 1
-            Dim a_arrByKeysKey As Object = a_itemhash.Keys
+            Dim itemKeys As Object = a_itemhash.Keys
             Try
                 Dim v_item
                 ' An error on any item silently stops the remaining items from being added.
-                For Each v_item In a_arrByKeysKey
+                For Each v_item In itemKeys
                     If CStr(v_item) <> a_default Then
                         .DropdownListEntries.Add(v_item, v_item)
                     End If

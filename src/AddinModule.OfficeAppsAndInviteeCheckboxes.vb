@@ -385,7 +385,7 @@ Partial Public Class AddinModule
     End Sub
     Public Sub fixLineEnd2(ByVal wDOC As Word.Document, ByVal startLine As Integer, ByVal endLine As Integer)
         Dim i As Integer
-        Dim hcc As Word.ContentControl = findContentControl(wDOC, "invitee1", False)
+        Dim firstInvitee As Word.ContentControl = findContentControl(wDOC, "invitee1", False)
         Dim wapp = wDOC.Parent
 
         wapp.Selection.HomeKey(unit:=Word.WdUnits.wdLine)
@@ -414,14 +414,14 @@ Partial Public Class AddinModule
                 End If
             Next
         End If
-        hcc = findContentControl(wDOC, "invitee1", True)
+        firstInvitee = findContentControl(wDOC, "invitee1", True)
         wapp = Nothing
         ' Must run after the line fixing, because the soft-hyphen placeholders keep names together
         ' until then.
         fixSpacePlaceholder(wDOC.Parent, wDOC)
     End Sub
     Public Sub fixSpacePlaceholder(ByVal wapp As Word.Application, ByVal wDOC As Word.Document)
-        Dim hcc As Word.ContentControl = findContentControl(wDOC, "invitee1", True)
+        Dim firstInvitee As Word.ContentControl = findContentControl(wDOC, "invitee1", True)
 
         With wapp.Selection.Find
             .Text = Chr(173)
