@@ -234,12 +234,12 @@ Partial Public Class AddinModule
                 appt = inspector.CurrentItem
                 ' One recipient is left out of the invited count, so 5 recipients show Invited: 4.
                 ' An empty list shows 0, not -1.
-                Dim totalint As Integer = appt.Recipients.Count - 1
-                If totalint < 0 Then totalint = 0
+                Dim invitedCount As Integer = appt.Recipients.Count - 1
+                If invitedCount < 0 Then invitedCount = 0
                 Dim accepts As Integer = 0
                 Dim declines As Integer = 0
                 Dim tentatives As Integer = 0
-                Dim invitees As Integer = 0
+                Dim notResponded As Integer = 0
 
                 AdxRibbonLabelResource.Caption = "Location: N/A"
 
@@ -288,20 +288,20 @@ Partial Public Class AddinModule
                         End If
                         ' None and NotResponded both count as not responded.
                         If rec.MeetingResponseStatus = OlResponseStatus.olResponseNone Then
-                            invitees += 1
+                            notResponded += 1
                         End If
                         If rec.MeetingResponseStatus = OlResponseStatus.olResponseNotResponded Then
-                            invitees += 1
+                            notResponded += 1
                         End If
                     End If
                 Next
                 ' Total and the button caption include every recipient, unlike Invited.
                 AdxRibbonLabelTotal.Caption = " Total: " & appt.Recipients.Count
-                AdxRibbonLabelInvited.Caption = " Invited: " & totalint
+                AdxRibbonLabelInvited.Caption = " Invited: " & invitedCount
                 AdxRibbonLabelAccepts.Caption = "Accepted: " & accepts
                 AdxRibbonLabelTentative.Caption = "Tentative: " & tentatives
                 AdxRibbonLabelRejected.Caption = "Declined: " & declines
-                AdxRibbonLabelNotResponded.Caption = "Not Responded: " & invitees
+                AdxRibbonLabelNotResponded.Caption = "Not Responded: " & notResponded
 
                 AdxRibbonButtonNumInvitees.Caption = appt.Recipients.Count & IIf(appt.Recipients.Count = 1, " Invitee", " Invitees")
 
@@ -429,9 +429,9 @@ Partial Public Class AddinModule
             selection = explorer.Selection
             a_appt = OutlookApp.ActiveInspector.CurrentItem
             ' The start is formatted as day, short month and two-digit year for emailAgenda.
-            Dim repmiddate As String = Format(a_appt.Start, "d MMM yy")
+            Dim apptStart As String = Format(a_appt.Start, "d MMM yy")
             Dim entryID As String = a_appt.EntryID
-            emailAgenda(CType(OutlookApp, Outlook.Application), a_appt, True, "", repmiddate, False)
+            emailAgenda(CType(OutlookApp, Outlook.Application), a_appt, True, "", apptStart, False)
 
         Catch ex As System.Exception
             MsgBox("BAM!!! Error emailing agenda." & vbCrLf & vbCrLf & ex.Message)
@@ -472,7 +472,7 @@ Partial Public Class AddinModule
                 Dim invite As Outlook.AppointmentItem = Nothing
                 invite = olkappchk.GetNamespace("MAPI").GetItemFromID(ApptID)
                 If Not IsNothing(invite) Then
-                    Dim middate As String
+                    Dim apptStart As String
                     Try
                         'save as if its not already saved
                         If WordDoc.Path = "" Then
@@ -483,12 +483,12 @@ Partial Public Class AddinModule
                         Try
                             ' The stored start is preferred. A missing or unparsable value falls
                             ' back to the meeting's own start.
-                            middate = WordDoc.CustomDocumentProperties.item("mfapptstart").value
-                            middate = Format(DateTime.Parse(middate), "d MMM yy")
+                            apptStart = WordDoc.CustomDocumentProperties.item("mfapptstart").value
+                            apptStart = Format(DateTime.Parse(apptStart), "d MMM yy")
                         Catch ex As System.Exception
-                            middate = Format(invite.Start, "d MMM yy")
+                            apptStart = Format(invite.Start, "d MMM yy")
                         End Try
-                        emailAgenda(olkappchk, invite, True, WordDoc.FullName, middate, True)
+                        emailAgenda(olkappchk, invite, True, WordDoc.FullName, apptStart, True)
 
                     Catch ex As System.Exception
                         MsgBox("CalmeDor - Unable to locate meeting")
