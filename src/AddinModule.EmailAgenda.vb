@@ -117,26 +117,26 @@ Partial Public Class AddinModule
                                ByRef oMail As Outlook.MailItem)
 
     Dim oRecip As Outlook.Recipient = Nothing
-    Dim rval As Object = Nothing
-    Dim bOrig As Boolean = False
+    Dim safeAppt As Object = Nothing
+    Dim bSafeAppt As Boolean = False
 
     ' If the wrapper object cannot be created, recipients are copied by display name instead of by
     ' SMTP address.
     Try
 
-      rval = CreateObject("Redemption.SafeAppointmentItem")
-      rval.authkey = "YOUR_AUTH_KEY"
-      rval.Item = oAppt
-      bOrig = True
+      safeAppt = CreateObject("Redemption.SafeAppointmentItem")
+      safeAppt.authkey = "YOUR_AUTH_KEY"
+      safeAppt.Item = oAppt
+      bSafeAppt = True
 
     Catch e As Exception
-      bOrig = False
+      bSafeAppt = False
     End Try
 
     With oMail
 
-      If bOrig Then
-        For Each recip In rval.Recipients
+      If bSafeAppt Then
+        For Each recip In safeAppt.Recipients
           'build the TO list
           If recip.Type <> Outlook.OlMeetingRecipientType.olResource Then
             oRecip = .Recipients.Add(recip.AddressEntry.smtpaddress)
@@ -159,7 +159,7 @@ Partial Public Class AddinModule
 
     End With
 
-    release(rval)
+    release(safeAppt)
     release(oRecip)
 
   End Sub
@@ -241,9 +241,9 @@ Partial Public Class AddinModule
               End Try
             Else
               'make the document
-              Dim bApplyTemplate As Boolean = False
+              Dim bShowDoc As Boolean = False
               Dim makeNewApp As Boolean
-              objWord = fillTemplate(objWordApp, objWord, apptItem, bApplyTemplate, makeNewApp, False)
+              objWord = fillTemplate(objWordApp, objWord, apptItem, bShowDoc, makeNewApp, False)
 
               If Not objWord Is Nothing Then
                 ' The name is saved without an extension. The attached path is read back from
@@ -366,10 +366,10 @@ Partial Public Class AddinModule
           End Try
         Else
           'make the document
-          Dim bApplyTemplate As Boolean = False
+          Dim bShowDoc As Boolean = False
           Dim makeNewApp As Boolean
           copyRTFBody(apptItem) ' the fill pastes the body from the clipboard
-          objWord = fillTemplate(objWordApp, objWord, apptItem, bApplyTemplate, makeNewApp, False)
+          objWord = fillTemplate(objWordApp, objWord, apptItem, bShowDoc, makeNewApp, False)
 
           If Not objWord Is Nothing Then
             objWord.SaveAs(FileName:=createFilenameFromAppt(apptItem), AddToRecentFiles:=True)
