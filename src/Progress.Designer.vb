@@ -14,7 +14,7 @@ Partial Class Progress
         End Try
     End Sub
     Friend WithEvents LabelProgress As System.Windows.Forms.Label
-    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents ProgressBarAgenda As System.Windows.Forms.ProgressBar
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
@@ -22,7 +22,7 @@ Partial Class Progress
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.LabelProgress = New System.Windows.Forms.Label()
-        Me.ProgressBar1 = New System.Windows.Forms.ProgressBar()
+        Me.ProgressBarAgenda = New System.Windows.Forms.ProgressBar()
         Me.SuspendLayout()
         '
         'LabelProgress
@@ -33,19 +33,19 @@ Partial Class Progress
         Me.LabelProgress.TabIndex = 0
         Me.LabelProgress.Text = "Creating the agenda..."
         '
-        'ProgressBar1
+        'ProgressBarAgenda
         '
-        Me.ProgressBar1.Location = New System.Drawing.Point(12, 40)
-        Me.ProgressBar1.Name = "ProgressBar1"
-        Me.ProgressBar1.Size = New System.Drawing.Size(300, 20)
-        Me.ProgressBar1.Style = System.Windows.Forms.ProgressBarStyle.Marquee
-        Me.ProgressBar1.TabIndex = 1
+        Me.ProgressBarAgenda.Location = New System.Drawing.Point(12, 40)
+        Me.ProgressBarAgenda.Name = "ProgressBarAgenda"
+        Me.ProgressBarAgenda.Size = New System.Drawing.Size(300, 20)
+        Me.ProgressBarAgenda.Style = System.Windows.Forms.ProgressBarStyle.Marquee
+        Me.ProgressBarAgenda.TabIndex = 1
         '
         'Progress
         '
         Me.ClientSize = New System.Drawing.Size(324, 72)
         Me.Controls.Add(Me.LabelProgress)
-        Me.Controls.Add(Me.ProgressBar1)
+        Me.Controls.Add(Me.ProgressBarAgenda)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Name = "Progress"
         Me.ShowInTaskbar = False
