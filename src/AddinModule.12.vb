@@ -333,7 +333,7 @@ Partial Public Class AddinModule
             File.Delete(filename)
             ' After deletion the ribbon switches back to offering Create Agenda.
             Me.AdxRibbonButtonDeleteAgenda.Visible = False
-            Me.AdxRibbonButton2.Caption = "Create Agenda"
+            Me.AdxRibbonButtonAgenda.Caption = "Create Agenda"
           Else
             MsgBox("Agenda Not deleted")
           End If

@@ -8,7 +8,7 @@ Partial Public Class AddinModule
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(AddinModule))
         Me.AdxRibbonTabOutlook = New AddinExpress.MSO.ADXRibbonTab(Me.components)
         Me.AdxRibbonGroup2 = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
-        Me.AdxRibbonButton2 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButtonAgenda = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.ImageListOutlook = New System.Windows.Forms.ImageList(Me.components)
         Me.AdxRibbonSplitButton2 = New AddinExpress.MSO.ADXRibbonSplitButton(Me.components)
         Me.AdxRibbonMenuBasic = New AddinExpress.MSO.ADXRibbonMenu(Me.components)
@@ -151,7 +151,7 @@ Partial Public Class AddinModule
         'AdxRibbonGroup2
         '
         Me.AdxRibbonGroup2.Caption = "CalmeDor"
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButton2)
+        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonAgenda)
         Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonSplitButton2)
         Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonCreateAndEmail)
         Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonAttachAgendaToAppt)
@@ -164,14 +164,14 @@ Partial Public Class AddinModule
         Me.AdxRibbonGroup2.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonGroup2.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonButton2
+        'AdxRibbonButtonAgenda
         '
-        Me.AdxRibbonButton2.Caption = "Create Agenda"
-        Me.AdxRibbonButton2.Id = "adxRibbonButton_900a9649a69f4c3f98c91f56cd62eb71"
-        Me.AdxRibbonButton2.Image = 4
-        Me.AdxRibbonButton2.ImageList = Me.ImageListOutlook
-        Me.AdxRibbonButton2.ImageTransparentColor = System.Drawing.Color.Violet
-        Me.AdxRibbonButton2.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButtonAgenda.Caption = "Create Agenda"
+        Me.AdxRibbonButtonAgenda.Id = "adxRibbonButton_900a9649a69f4c3f98c91f56cd62eb71"
+        Me.AdxRibbonButtonAgenda.Image = 4
+        Me.AdxRibbonButtonAgenda.ImageList = Me.ImageListOutlook
+        Me.AdxRibbonButtonAgenda.ImageTransparentColor = System.Drawing.Color.Violet
+        Me.AdxRibbonButtonAgenda.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'ImageListOutlook
         '

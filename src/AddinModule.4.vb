@@ -85,7 +85,7 @@ Partial Public Class AddinModule
 
 #Region "Ribbon Buttons"
 
-    Private Sub AdxRibbonButtonAgenda_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean) Handles AdxRibbonButton2.OnClick
+    Private Sub AdxRibbonButtonAgenda_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean) Handles AdxRibbonButtonAgenda.OnClick
 
         ' The licence check comes before any COM object is acquired, so exiting here leaves
         ' nothing to release.

@@ -307,11 +307,11 @@ Partial Public Class AddinModule
                 AdxRibbonButtonNumInvitees.Caption = appt.Recipients.Count & IIf(appt.Recipients.Count = 1, " Invitee", " Invitees")
 
                 If hasAgenda(appt) Then
-                    AdxRibbonButton2.Caption = "Edit Agenda"
+                    AdxRibbonButtonAgenda.Caption = "Edit Agenda"
                     AdxRibbonButtonDeleteAgenda.Visible = True
                 Else
                     AdxRibbonButtonDeleteAgenda.Visible = False
-                    AdxRibbonButton2.Caption = "Create Agenda"
+                    AdxRibbonButtonAgenda.Caption = "Create Agenda"
 
                 End If
 

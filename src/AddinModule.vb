@@ -41,7 +41,7 @@ Partial Public Class AddinModule
     Private outlookItemEvents As OutlookItemEventsClassMF
     Friend WithEvents AdxRibbonTabOutlook As AddinExpress.MSO.ADXRibbonTab
     Friend WithEvents AdxRibbonGroup2 As AddinExpress.MSO.ADXRibbonGroup
-    Friend WithEvents AdxRibbonButton2 As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents AdxRibbonButtonAgenda As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonSetDefaultTemplate As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonEditDefaultTemplate As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonAbout As AddinExpress.MSO.ADXRibbonButton
