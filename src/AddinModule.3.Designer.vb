@@ -21,7 +21,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonDuplicateMeeting = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButton5 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonMeetingSummary = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonButtonResetRegistration = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButtonSettings = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonGroupInviteGroups = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
         Me.AdxRibbonSplitButton1 = New AddinExpress.MSO.ADXRibbonSplitButton(Me.components)
         Me.AdxRibbonMenu1 = New AddinExpress.MSO.ADXRibbonMenu(Me.components)
@@ -159,7 +159,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonDuplicateMeeting)
         Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButton5)
         Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonMeetingSummary)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonResetRegistration)
+        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonSettings)
         Me.AdxRibbonGroup2.Id = "adxRibbonGroup_a6ea221885be40eebbd37e31dcc26ced"
         Me.AdxRibbonGroup2.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonGroup2.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
@@ -307,14 +307,14 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonMeetingSummary.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonButtonMeetingSummary.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonButtonResetRegistration
+        'AdxRibbonButtonSettings
         '
-        Me.AdxRibbonButtonResetRegistration.Caption = "Settings"
-        Me.AdxRibbonButtonResetRegistration.Id = "adxRibbonButton_e4a6fff922904f889cae0deee24ebe3a"
-        Me.AdxRibbonButtonResetRegistration.Image = 9
-        Me.AdxRibbonButtonResetRegistration.ImageList = Me.ImageListOutlook
-        Me.AdxRibbonButtonResetRegistration.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButtonResetRegistration.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButtonSettings.Caption = "Settings"
+        Me.AdxRibbonButtonSettings.Id = "adxRibbonButton_e4a6fff922904f889cae0deee24ebe3a"
+        Me.AdxRibbonButtonSettings.Image = 9
+        Me.AdxRibbonButtonSettings.ImageList = Me.ImageListOutlook
+        Me.AdxRibbonButtonSettings.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonButtonSettings.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonGroupInviteGroups
         '

@@ -343,7 +343,7 @@ Partial Public Class AddinModule
         End If
     End Sub
 
-    Private Sub AdxRibbonButtonResetRegistration_OnClick(ByVal sender As System.Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As System.Boolean) Handles AdxRibbonButtonResetRegistration.OnClick
+    Private Sub AdxRibbonButtonSettings_OnClick(ByVal sender As System.Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As System.Boolean) Handles AdxRibbonButtonSettings.OnClick
         toggleRibbonGroupsViewed()
     End Sub
 
@@ -358,7 +358,7 @@ Partial Public Class AddinModule
                 Case 0 'Settings viewed
                     AdxRibbonGroup2.Visible = True
                     AdxRibbonGroupSettings.Visible = False
-                    AdxRibbonButtonResetRegistration.Image = 9 'Set image to Min
+                    AdxRibbonButtonSettings.Image = 9 'Set image to Min
                     ribbongroupview = 1
                 Case 1 'Admin group viewed
                     AdxRibbonGroup2.Visible = True
@@ -368,14 +368,14 @@ Partial Public Class AddinModule
                         AdxRibbonButtonToggleDebug.Caption = "Show All Errors"
                     End If
                     AdxRibbonGroupSettings.Visible = True
-                    AdxRibbonButtonResetRegistration.Image = 8 'Set image to Max
+                    AdxRibbonButtonSettings.Image = 8 'Set image to Max
                     ribbongroupview = 0
                     AdxRibbonGroupAttendeeInfo.Visible = True
                 Case Else 'Ribbon switched to Register
                     AdxRibbonGroup2.Visible = True
                     AdxRibbonGroupSettings.Visible = False
                     AdxRibbonGroupAttendeeInfo.Visible = False
-                    AdxRibbonButtonResetRegistration.Image = 9 'Set image to Min
+                    AdxRibbonButtonSettings.Image = 9 'Set image to Min
                     ribbongroupview = 1
             End Select
         Else
