@@ -7,7 +7,7 @@ Partial Public Class AddinModule
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(AddinModule))
         Me.AdxRibbonTabOutlook = New AddinExpress.MSO.ADXRibbonTab(Me.components)
-        Me.AdxRibbonGroup2 = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
+        Me.AdxRibbonGroupAgenda = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
         Me.AdxRibbonButtonAgenda = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.ImageListOutlook = New System.Windows.Forms.ImageList(Me.components)
         Me.AdxRibbonSplitButton2 = New AddinExpress.MSO.ADXRibbonSplitButton(Me.components)
@@ -90,7 +90,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonWordTest = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonEditTemplate = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonWordMeetingSummary = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonGroup3 = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
+        Me.AdxRibbonGroupBasics = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
         Me.AdxRibbonButtonSubject = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonLocation = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonOrganizer = New AddinExpress.MSO.ADXRibbonButton(Me.components)
@@ -140,7 +140,7 @@ Partial Public Class AddinModule
         'AdxRibbonTabOutlook
         '
         Me.AdxRibbonTabOutlook.Caption = "CalmeDor"
-        Me.AdxRibbonTabOutlook.Controls.Add(Me.AdxRibbonGroup2)
+        Me.AdxRibbonTabOutlook.Controls.Add(Me.AdxRibbonGroupAgenda)
         Me.AdxRibbonTabOutlook.Controls.Add(Me.AdxRibbonGroupInviteGroups)
         Me.AdxRibbonTabOutlook.Controls.Add(Me.AdxRibbonGroupAttendeeInfo)
         Me.AdxRibbonTabOutlook.Controls.Add(Me.AdxRibbonGroupSettings)
@@ -148,21 +148,21 @@ Partial Public Class AddinModule
         Me.AdxRibbonTabOutlook.IdMso = "TabAppointment"
         Me.AdxRibbonTabOutlook.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonGroup2
+        'AdxRibbonGroupAgenda
         '
-        Me.AdxRibbonGroup2.Caption = "CalmeDor"
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonAgenda)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonSplitButton2)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonCreateAndEmail)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonAttachAgendaToAppt)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonDeleteAgenda)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonDuplicateMeeting)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButton5)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonMeetingSummary)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonSettings)
-        Me.AdxRibbonGroup2.Id = "adxRibbonGroup_a6ea221885be40eebbd37e31dcc26ced"
-        Me.AdxRibbonGroup2.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonGroup2.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonGroupAgenda.Caption = "CalmeDor"
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonAgenda)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonSplitButton2)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonCreateAndEmail)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonAttachAgendaToAppt)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonDeleteAgenda)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonDuplicateMeeting)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButton5)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonMeetingSummary)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonSettings)
+        Me.AdxRibbonGroupAgenda.Id = "adxRibbonGroup_a6ea221885be40eebbd37e31dcc26ced"
+        Me.AdxRibbonGroupAgenda.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonGroupAgenda.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonButtonAgenda
         '
@@ -767,7 +767,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonTabWord.Caption = "CALMEDOR"
         Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroupActionList)
         Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroupTools)
-        Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroup3)
+        Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroupBasics)
         Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroupDateTime)
         Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroupInvitees)
         Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroupInformation)
@@ -901,20 +901,20 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonWordMeetingSummary.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonButtonWordMeetingSummary.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrWordDocument, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonGroup3
+        'AdxRibbonGroupBasics
         '
-        Me.AdxRibbonGroup3.Caption = "Edit Template-Basics"
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonSubject)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonLocation)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonOrganizer)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonBody)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonCallinNumber)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonCallInCode)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonOnlineLink)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonCategories)
-        Me.AdxRibbonGroup3.Id = "adxRibbonGroup_7635ed9b96bb414294b4b623fa52d085"
-        Me.AdxRibbonGroup3.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonGroup3.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrWordDocument, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonGroupBasics.Caption = "Edit Template-Basics"
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonSubject)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonLocation)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonOrganizer)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonBody)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonCallinNumber)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonCallInCode)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonOnlineLink)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonCategories)
+        Me.AdxRibbonGroupBasics.Id = "adxRibbonGroup_7635ed9b96bb414294b4b623fa52d085"
+        Me.AdxRibbonGroupBasics.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonGroupBasics.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrWordDocument, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonButtonSubject
         '

@@ -356,12 +356,12 @@ Partial Public Class AddinModule
         If ThisLicense.isActive Then
             Select Case ribbongroupview
                 Case 0 'Settings viewed
-                    AdxRibbonGroup2.Visible = True
+                    AdxRibbonGroupAgenda.Visible = True
                     AdxRibbonGroupSettings.Visible = False
                     AdxRibbonButtonSettings.Image = 9 'Set image to Min
                     ribbongroupview = 1
                 Case 1 'Admin group viewed
-                    AdxRibbonGroup2.Visible = True
+                    AdxRibbonGroupAgenda.Visible = True
                     If (DEBUG) Then
                         AdxRibbonButtonToggleDebug.Caption = "Show Fewer Errors"
                     Else
@@ -372,14 +372,14 @@ Partial Public Class AddinModule
                     ribbongroupview = 0
                     AdxRibbonGroupAttendeeInfo.Visible = True
                 Case Else 'Ribbon switched to Register
-                    AdxRibbonGroup2.Visible = True
+                    AdxRibbonGroupAgenda.Visible = True
                     AdxRibbonGroupSettings.Visible = False
                     AdxRibbonGroupAttendeeInfo.Visible = False
                     AdxRibbonButtonSettings.Image = 9 'Set image to Min
                     ribbongroupview = 1
             End Select
         Else
-            AdxRibbonGroup2.Visible = False
+            AdxRibbonGroupAgenda.Visible = False
             AdxRibbonGroupAttendeeInfo.Visible = False
             AdxRibbonGroupSettings.Visible = True
 

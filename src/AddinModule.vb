@@ -40,7 +40,7 @@ Partial Public Class AddinModule
     ''' </summary>
     Private outlookItemEvents As OutlookItemEventsClassMF
     Friend WithEvents AdxRibbonTabOutlook As AddinExpress.MSO.ADXRibbonTab
-    Friend WithEvents AdxRibbonGroup2 As AddinExpress.MSO.ADXRibbonGroup
+    Friend WithEvents AdxRibbonGroupAgenda As AddinExpress.MSO.ADXRibbonGroup
     Friend WithEvents AdxRibbonButtonAgenda As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonSetDefaultTemplate As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonEditDefaultTemplate As AddinExpress.MSO.ADXRibbonButton
@@ -82,7 +82,7 @@ Partial Public Class AddinModule
     Friend WithEvents AdxRibbonGroupActionList As AddinExpress.MSO.ADXRibbonGroup
     Friend WithEvents AdxRibbonButtondDuplicateRow As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonAddRaid As AddinExpress.MSO.ADXRibbonButton
-    Friend WithEvents AdxRibbonGroup3 As AddinExpress.MSO.ADXRibbonGroup
+    Friend WithEvents AdxRibbonGroupBasics As AddinExpress.MSO.ADXRibbonGroup
     Friend WithEvents AdxRibbonButtonSubject As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonLocation As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonStart As AddinExpress.MSO.ADXRibbonButton
