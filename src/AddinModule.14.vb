@@ -301,7 +301,7 @@ Partial Public Class AddinModule
 
     End Sub
 
-    Private Sub AdxRibbonSplitButton1_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonSplitButton1.OnClick
+    Private Sub AdxRibbonSplitButtonRooms_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonSplitButtonRooms.OnClick
 
         Try
 

@@ -23,15 +23,15 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonMeetingSummary = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonSettings = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonGroupInviteGroups = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
-        Me.AdxRibbonSplitButton1 = New AddinExpress.MSO.ADXRibbonSplitButton(Me.components)
-        Me.AdxRibbonMenu1 = New AddinExpress.MSO.ADXRibbonMenu(Me.components)
+        Me.AdxRibbonSplitButtonRooms = New AddinExpress.MSO.ADXRibbonSplitButton(Me.components)
+        Me.AdxRibbonMenuRooms = New AddinExpress.MSO.ADXRibbonMenu(Me.components)
         Me.AdxRibbonMenuSeparatorRooms = New AddinExpress.MSO.ADXRibbonMenuSeparator(Me.components)
         Me.AdxRibbonButtonRooms1 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonRooms2 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonRooms3 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonRooms4 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonRooms5 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonMenuSeparator1 = New AddinExpress.MSO.ADXRibbonMenuSeparator(Me.components)
+        Me.AdxRibbonMenuSeparatorRoomsSettings = New AddinExpress.MSO.ADXRibbonMenuSeparator(Me.components)
         Me.AdxRibbonButtonEdit = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonTest = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonFindAddressee = New AddinExpress.MSO.ADXRibbonButton(Me.components)
@@ -44,7 +44,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonPeople3 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonPeople4 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonPeople5 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonMenuSeparator2 = New AddinExpress.MSO.ADXRibbonMenuSeparator(Me.components)
+        Me.AdxRibbonMenuSeparatorTeamsSettings = New AddinExpress.MSO.ADXRibbonMenuSeparator(Me.components)
         Me.AdxRibbonButtonPeopleEdit = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonRemoveInvitee = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonNumInvitees = New AddinExpress.MSO.ADXRibbonButton(Me.components)
@@ -319,7 +319,7 @@ Partial Public Class AddinModule
         'AdxRibbonGroupInviteGroups
         '
         Me.AdxRibbonGroupInviteGroups.Caption = "Invitees"
-        Me.AdxRibbonGroupInviteGroups.Controls.Add(Me.AdxRibbonSplitButton1)
+        Me.AdxRibbonGroupInviteGroups.Controls.Add(Me.AdxRibbonSplitButtonRooms)
         Me.AdxRibbonGroupInviteGroups.Controls.Add(Me.AdxRibbonButtonTest)
         Me.AdxRibbonGroupInviteGroups.Controls.Add(Me.AdxRibbonFindAddressee)
         Me.AdxRibbonGroupInviteGroups.Controls.Add(Me.AdxRibbonButtonSortInvitees)
@@ -330,31 +330,31 @@ Partial Public Class AddinModule
         Me.AdxRibbonGroupInviteGroups.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonGroupInviteGroups.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonSplitButton1
+        'AdxRibbonSplitButtonRooms
         '
-        Me.AdxRibbonSplitButton1.Caption = "Find Room"
-        Me.AdxRibbonSplitButton1.Controls.Add(Me.AdxRibbonMenu1)
-        Me.AdxRibbonSplitButton1.Id = "adxRibbonSplitButton_f6fd96e530864a1495d97863899d54d4"
-        Me.AdxRibbonSplitButton1.Image = 22
-        Me.AdxRibbonSplitButton1.ImageList = Me.ImageListOutlook
-        Me.AdxRibbonSplitButton1.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonSplitButton1.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
-        Me.AdxRibbonSplitButton1.ToggleButton = True
+        Me.AdxRibbonSplitButtonRooms.Caption = "Find Room"
+        Me.AdxRibbonSplitButtonRooms.Controls.Add(Me.AdxRibbonMenuRooms)
+        Me.AdxRibbonSplitButtonRooms.Id = "adxRibbonSplitButton_f6fd96e530864a1495d97863899d54d4"
+        Me.AdxRibbonSplitButtonRooms.Image = 22
+        Me.AdxRibbonSplitButtonRooms.ImageList = Me.ImageListOutlook
+        Me.AdxRibbonSplitButtonRooms.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonSplitButtonRooms.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonSplitButtonRooms.ToggleButton = True
         '
-        'AdxRibbonMenu1
+        'AdxRibbonMenuRooms
         '
-        Me.AdxRibbonMenu1.Caption = "AdxRibbonMenu1"
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonMenuSeparatorRooms)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonButtonRooms1)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonButtonRooms2)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonButtonRooms3)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonButtonRooms4)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonButtonRooms5)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonMenuSeparator1)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonButtonEdit)
-        Me.AdxRibbonMenu1.Id = "adxRibbonMenu_4853438c2a514fdcb450b80ffcec424e"
-        Me.AdxRibbonMenu1.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonMenu1.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonMenuRooms.Caption = "AdxRibbonMenu1"
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonMenuSeparatorRooms)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonButtonRooms1)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonButtonRooms2)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonButtonRooms3)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonButtonRooms4)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonButtonRooms5)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonMenuSeparatorRoomsSettings)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonButtonEdit)
+        Me.AdxRibbonMenuRooms.Id = "adxRibbonMenu_4853438c2a514fdcb450b80ffcec424e"
+        Me.AdxRibbonMenuRooms.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonMenuRooms.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonMenuSeparatorRooms
         '
@@ -402,11 +402,11 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonRooms5.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         Me.AdxRibbonButtonRooms5.Tag = 10
         '
-        'AdxRibbonMenuSeparator1
+        'AdxRibbonMenuSeparatorRoomsSettings
         '
-        Me.AdxRibbonMenuSeparator1.Caption = "Settings"
-        Me.AdxRibbonMenuSeparator1.Id = "adxRibbonMenuSeparator_49c3528f995c4c5d94675851563a421b"
-        Me.AdxRibbonMenuSeparator1.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonMenuSeparatorRoomsSettings.Caption = "Settings"
+        Me.AdxRibbonMenuSeparatorRoomsSettings.Id = "adxRibbonMenuSeparator_49c3528f995c4c5d94675851563a421b"
+        Me.AdxRibbonMenuSeparatorRoomsSettings.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonButtonEdit
         '
@@ -462,7 +462,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonMenuTeams.Controls.Add(Me.AdxRibbonButtonPeople3)
         Me.AdxRibbonMenuTeams.Controls.Add(Me.AdxRibbonButtonPeople4)
         Me.AdxRibbonMenuTeams.Controls.Add(Me.AdxRibbonButtonPeople5)
-        Me.AdxRibbonMenuTeams.Controls.Add(Me.AdxRibbonMenuSeparator2)
+        Me.AdxRibbonMenuTeams.Controls.Add(Me.AdxRibbonMenuSeparatorTeamsSettings)
         Me.AdxRibbonMenuTeams.Controls.Add(Me.AdxRibbonButtonPeopleEdit)
         Me.AdxRibbonMenuTeams.Id = "adxRibbonMenu_d66e116d403e4c1a975cc2545a2c03d4"
         Me.AdxRibbonMenuTeams.ImageTransparentColor = System.Drawing.Color.Transparent
@@ -509,11 +509,11 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonPeople5.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonButtonPeople5.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonMenuSeparator2
+        'AdxRibbonMenuSeparatorTeamsSettings
         '
-        Me.AdxRibbonMenuSeparator2.Caption = "Settings"
-        Me.AdxRibbonMenuSeparator2.Id = "adxRibbonMenuSeparator_36557e866d6e4b93b0ffe70687975b3f"
-        Me.AdxRibbonMenuSeparator2.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonMenuSeparatorTeamsSettings.Caption = "Settings"
+        Me.AdxRibbonMenuSeparatorTeamsSettings.Id = "adxRibbonMenuSeparator_36557e866d6e4b93b0ffe70687975b3f"
+        Me.AdxRibbonMenuSeparatorTeamsSettings.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonButtonPeopleEdit
         '

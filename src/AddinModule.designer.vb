@@ -3,7 +3,7 @@ Partial Public Class AddinModule
 
   Friend WithEvents AdxRibbonButtonRooms2 As AddinExpress.MSO.ADXRibbonButton
   Friend WithEvents AdxRibbonGroup4 As AddinExpress.MSO.ADXRibbonGroup
-  Friend WithEvents AdxRibbonMenuSeparator1 As AddinExpress.MSO.ADXRibbonMenuSeparator
+  Friend WithEvents AdxRibbonMenuSeparatorRoomsSettings As AddinExpress.MSO.ADXRibbonMenuSeparator
   Friend WithEvents AdxRibbonButtonEditGroups As AddinExpress.MSO.ADXRibbonButton
   Friend WithEvents AdxRibbonCheckBox1 As AddinExpress.MSO.ADXRibbonCheckBox
   Friend WithEvents AdxRibbonCheckBox2 As AddinExpress.MSO.ADXRibbonCheckBox
@@ -22,7 +22,7 @@ Partial Public Class AddinModule
   Friend WithEvents AdxRibbonButtonPeople3 As AddinExpress.MSO.ADXRibbonButton
   Friend WithEvents AdxRibbonButtonPeople4 As AddinExpress.MSO.ADXRibbonButton
   Friend WithEvents AdxRibbonButtonPeople5 As AddinExpress.MSO.ADXRibbonButton
-  Friend WithEvents AdxRibbonMenuSeparator2 As AddinExpress.MSO.ADXRibbonMenuSeparator
+  Friend WithEvents AdxRibbonMenuSeparatorTeamsSettings As AddinExpress.MSO.ADXRibbonMenuSeparator
   Friend WithEvents AdxRibbonButtonPeopleEdit As AddinExpress.MSO.ADXRibbonButton
   Friend WithEvents AdxRibbonButtonRestoreTemplates As AddinExpress.MSO.ADXRibbonButton
   Friend WithEvents AdxRibbonButtonCategories As AddinExpress.MSO.ADXRibbonButton

@@ -126,8 +126,8 @@ Partial Public Class AddinModule
     Friend WithEvents AdxRibbonButtonDuplicateTask As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButton6 As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonGroupPath As AddinExpress.MSO.ADXRibbonGroup
-    Friend WithEvents AdxRibbonSplitButton1 As AddinExpress.MSO.ADXRibbonSplitButton
-    Friend WithEvents AdxRibbonMenu1 As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents AdxRibbonSplitButtonRooms As AddinExpress.MSO.ADXRibbonSplitButton
+    Friend WithEvents AdxRibbonMenuRooms As AddinExpress.MSO.ADXRibbonMenu
     Friend WithEvents AdxRibbonMenuSeparatorRooms As AddinExpress.MSO.ADXRibbonMenuSeparator
     ''' <summary>
     ''' Five fixed room slots, Rooms1 to Rooms5, with no sixth field. Code that fills them by
