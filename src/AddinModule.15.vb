@@ -326,7 +326,7 @@ Partial Public Class AddinModule
     End Sub
 
 
-    Private Sub AdxRibbonButton5_OnClick(ByVal sender As System.Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As System.Boolean) Handles AdxRibbonButton5.OnClick
+    Private Sub AdxRibbonButtonFocusWordDoc_OnClick(ByVal sender As System.Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As System.Boolean) Handles AdxRibbonButtonFocusWordDoc.OnClick
 
     End Sub
 

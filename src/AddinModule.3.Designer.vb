@@ -19,7 +19,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonAttachAgendaToAppt = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonDeleteAgenda = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonDuplicateMeeting = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonButton5 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButtonFocusWordDoc = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonMeetingSummary = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonSettings = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonGroupInviteGroups = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
@@ -157,7 +157,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonAttachAgendaToAppt)
         Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonDeleteAgenda)
         Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonDuplicateMeeting)
-        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButton5)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonFocusWordDoc)
         Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonMeetingSummary)
         Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonSettings)
         Me.AdxRibbonGroupAgenda.Id = "adxRibbonGroup_a6ea221885be40eebbd37e31dcc26ced"
@@ -290,13 +290,13 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonDuplicateMeeting.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonButtonDuplicateMeeting.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonButton5
+        'AdxRibbonButtonFocusWordDoc
         '
-        Me.AdxRibbonButton5.Caption = "Focus Word Doc"
-        Me.AdxRibbonButton5.Id = "adxRibbonButton_01514ecd660a4c82bcb621193a236033"
-        Me.AdxRibbonButton5.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButton5.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
-        Me.AdxRibbonButton5.Visible = False
+        Me.AdxRibbonButtonFocusWordDoc.Caption = "Focus Word Doc"
+        Me.AdxRibbonButtonFocusWordDoc.Id = "adxRibbonButton_01514ecd660a4c82bcb621193a236033"
+        Me.AdxRibbonButtonFocusWordDoc.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonButtonFocusWordDoc.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButtonFocusWordDoc.Visible = False
         '
         'AdxRibbonButtonMeetingSummary
         '

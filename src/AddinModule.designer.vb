@@ -37,6 +37,6 @@ Partial Public Class AddinModule
   Friend WithEvents AdxRibbonButtonOpenMeetingFromWord As AddinExpress.MSO.ADXRibbonButton
   Friend WithEvents AdxRibbonButtonWordTest As AddinExpress.MSO.ADXRibbonButton
   Private WithEvents AdxOlFormsManager1 As AddinExpress.OL.ADXOlFormsManager
-  Friend WithEvents AdxRibbonButton5 As AddinExpress.MSO.ADXRibbonButton
+  Friend WithEvents AdxRibbonButtonFocusWordDoc As AddinExpress.MSO.ADXRibbonButton
   Friend WithEvents AdxRibbonButtonAttachAgendaToAppt As AddinExpress.MSO.ADXRibbonButton
 End Class
