@@ -10,11 +10,11 @@ Partial Public Class AddinModule
         Me.AdxRibbonGroupAgenda = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
         Me.AdxRibbonButtonAgenda = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.ImageListOutlook = New System.Windows.Forms.ImageList(Me.components)
-        Me.AdxRibbonSplitButton2 = New AddinExpress.MSO.ADXRibbonSplitButton(Me.components)
+        Me.AdxRibbonSplitButtonAgendas = New AddinExpress.MSO.ADXRibbonSplitButton(Me.components)
         Me.AdxRibbonMenuBasic = New AddinExpress.MSO.ADXRibbonMenu(Me.components)
-        Me.AdxRibbonButton1 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonButton3 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonButton4 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButtonBasicAgenda = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButtonActionItems = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButtonRida = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonCreateAndEmail = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonAttachAgendaToAppt = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonDeleteAgenda = New AddinExpress.MSO.ADXRibbonButton(Me.components)
@@ -152,7 +152,7 @@ Partial Public Class AddinModule
         '
         Me.AdxRibbonGroupAgenda.Caption = "CalmeDor"
         Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonAgenda)
-        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonSplitButton2)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonSplitButtonAgendas)
         Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonCreateAndEmail)
         Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonAttachAgendaToAppt)
         Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonDeleteAgenda)
@@ -212,45 +212,45 @@ Partial Public Class AddinModule
         Me.ImageListOutlook.Images.SetKeyName(32, "Delete-32.png")
         Me.ImageListOutlook.Images.SetKeyName(33, "Attach Filled.png")
         '
-        'AdxRibbonSplitButton2
+        'AdxRibbonSplitButtonAgendas
         '
-        Me.AdxRibbonSplitButton2.Caption = "Agendas"
-        Me.AdxRibbonSplitButton2.Controls.Add(Me.AdxRibbonMenuBasic)
-        Me.AdxRibbonSplitButton2.Id = "adxRibbonSplitButton_730c3fb13b064e3887eb0ce643a9509a"
-        Me.AdxRibbonSplitButton2.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonSplitButton2.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
-        Me.AdxRibbonSplitButton2.Visible = False
+        Me.AdxRibbonSplitButtonAgendas.Caption = "Agendas"
+        Me.AdxRibbonSplitButtonAgendas.Controls.Add(Me.AdxRibbonMenuBasic)
+        Me.AdxRibbonSplitButtonAgendas.Id = "adxRibbonSplitButton_730c3fb13b064e3887eb0ce643a9509a"
+        Me.AdxRibbonSplitButtonAgendas.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonSplitButtonAgendas.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonSplitButtonAgendas.Visible = False
         '
         'AdxRibbonMenuBasic
         '
         Me.AdxRibbonMenuBasic.Caption = "Basic Agenda"
-        Me.AdxRibbonMenuBasic.Controls.Add(Me.AdxRibbonButton1)
-        Me.AdxRibbonMenuBasic.Controls.Add(Me.AdxRibbonButton3)
-        Me.AdxRibbonMenuBasic.Controls.Add(Me.AdxRibbonButton4)
+        Me.AdxRibbonMenuBasic.Controls.Add(Me.AdxRibbonButtonBasicAgenda)
+        Me.AdxRibbonMenuBasic.Controls.Add(Me.AdxRibbonButtonActionItems)
+        Me.AdxRibbonMenuBasic.Controls.Add(Me.AdxRibbonButtonRida)
         Me.AdxRibbonMenuBasic.Id = "adxRibbonMenu_f93874d898e946ef987abc12a9a50644"
         Me.AdxRibbonMenuBasic.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonMenuBasic.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonButton1
+        'AdxRibbonButtonBasicAgenda
         '
-        Me.AdxRibbonButton1.Caption = "Basic Agenda"
-        Me.AdxRibbonButton1.Id = "adxRibbonButton_5f4d28f1bc6e4d6e85aa7b2ee045f7d9"
-        Me.AdxRibbonButton1.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButton1.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButtonBasicAgenda.Caption = "Basic Agenda"
+        Me.AdxRibbonButtonBasicAgenda.Id = "adxRibbonButton_5f4d28f1bc6e4d6e85aa7b2ee045f7d9"
+        Me.AdxRibbonButtonBasicAgenda.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonButtonBasicAgenda.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonButton3
+        'AdxRibbonButtonActionItems
         '
-        Me.AdxRibbonButton3.Caption = "Action Items"
-        Me.AdxRibbonButton3.Id = "adxRibbonButton_a457f25e175e49b584f16eebd18b0681"
-        Me.AdxRibbonButton3.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButton3.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButtonActionItems.Caption = "Action Items"
+        Me.AdxRibbonButtonActionItems.Id = "adxRibbonButton_a457f25e175e49b584f16eebd18b0681"
+        Me.AdxRibbonButtonActionItems.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonButtonActionItems.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonButton4
+        'AdxRibbonButtonRida
         '
-        Me.AdxRibbonButton4.Caption = "RIDA"
-        Me.AdxRibbonButton4.Id = "adxRibbonButton_9fcabf22d8d44690be64b198c0ed8c13"
-        Me.AdxRibbonButton4.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButton4.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButtonRida.Caption = "RIDA"
+        Me.AdxRibbonButtonRida.Id = "adxRibbonButton_9fcabf22d8d44690be64b198c0ed8c13"
+        Me.AdxRibbonButtonRida.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonButtonRida.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonButtonCreateAndEmail
         '

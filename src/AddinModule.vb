@@ -69,11 +69,11 @@ Partial Public Class AddinModule
     Friend WithEvents AdxRibbonTabWord As AddinExpress.MSO.ADXRibbonTab
     Friend WithEvents AdxRibbonGroupDateTime As AddinExpress.MSO.ADXRibbonGroup
     Friend WithEvents AdxRibbonGroupInvitees As AddinExpress.MSO.ADXRibbonGroup
-    Friend WithEvents AdxRibbonSplitButton2 As AddinExpress.MSO.ADXRibbonSplitButton
+    Friend WithEvents AdxRibbonSplitButtonAgendas As AddinExpress.MSO.ADXRibbonSplitButton
     Friend WithEvents AdxRibbonMenuBasic As AddinExpress.MSO.ADXRibbonMenu
-    Friend WithEvents AdxRibbonButton1 As AddinExpress.MSO.ADXRibbonButton
-    Friend WithEvents AdxRibbonButton3 As AddinExpress.MSO.ADXRibbonButton
-    Friend WithEvents AdxRibbonButton4 As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents AdxRibbonButtonBasicAgenda As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents AdxRibbonButtonActionItems As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents AdxRibbonButtonRida As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonCreateAndEmail As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonEmailInvitees As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonWordAbout As AddinExpress.MSO.ADXRibbonButton
