@@ -63,10 +63,10 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonEditDefaultTemplate = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonRegister = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonHelp = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonDropDown1 = New AddinExpress.MSO.ADXRibbonDropDown(Me.components)
-        Me.AdxRibbonItem4 = New AddinExpress.MSO.ADXRibbonItem(Me.components)
-        Me.AdxRibbonItem5 = New AddinExpress.MSO.ADXRibbonItem(Me.components)
-        Me.AdxRibbonItem6 = New AddinExpress.MSO.ADXRibbonItem(Me.components)
+        Me.AdxRibbonDropDownCreate = New AddinExpress.MSO.ADXRibbonDropDown(Me.components)
+        Me.AdxRibbonItemSimple = New AddinExpress.MSO.ADXRibbonItem(Me.components)
+        Me.AdxRibbonItemAction = New AddinExpress.MSO.ADXRibbonItem(Me.components)
+        Me.AdxRibbonItemRaid = New AddinExpress.MSO.ADXRibbonItem(Me.components)
         Me.AdxRibbonButtonRestoreTemplates = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonToggleDebug = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonMeetingSummaryBack = New AddinExpress.MSO.ADXRibbonButton(Me.components)
@@ -618,7 +618,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonButtonEditDefaultTemplate)
         Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonButtonRegister)
         Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonButtonHelp)
-        Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonDropDown1)
+        Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonDropDownCreate)
         Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonButtonRestoreTemplates)
         Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonButtonToggleDebug)
         Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonButtonMeetingSummaryBack)
@@ -666,36 +666,36 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonHelp.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonButtonHelp.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonDropDown1
+        'AdxRibbonDropDownCreate
         '
-        Me.AdxRibbonDropDown1.Caption = "Create"
-        Me.AdxRibbonDropDown1.Id = "adxRibbonDropDown_b8de453b620f4ffaa6940dfe98840634"
-        Me.AdxRibbonDropDown1.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonDropDown1.Items.Add(Me.AdxRibbonItem4)
-        Me.AdxRibbonDropDown1.Items.Add(Me.AdxRibbonItem5)
-        Me.AdxRibbonDropDown1.Items.Add(Me.AdxRibbonItem6)
-        Me.AdxRibbonDropDown1.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
-        Me.AdxRibbonDropDown1.SelectedItemId = "adxRibbonItem_ea87bd101e2a440cb1198115de978dfb"
-        Me.AdxRibbonDropDown1.ShowCaption = False
-        Me.AdxRibbonDropDown1.Visible = False
+        Me.AdxRibbonDropDownCreate.Caption = "Create"
+        Me.AdxRibbonDropDownCreate.Id = "adxRibbonDropDown_b8de453b620f4ffaa6940dfe98840634"
+        Me.AdxRibbonDropDownCreate.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonDropDownCreate.Items.Add(Me.AdxRibbonItemSimple)
+        Me.AdxRibbonDropDownCreate.Items.Add(Me.AdxRibbonItemAction)
+        Me.AdxRibbonDropDownCreate.Items.Add(Me.AdxRibbonItemRaid)
+        Me.AdxRibbonDropDownCreate.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonDropDownCreate.SelectedItemId = "adxRibbonItem_ea87bd101e2a440cb1198115de978dfb"
+        Me.AdxRibbonDropDownCreate.ShowCaption = False
+        Me.AdxRibbonDropDownCreate.Visible = False
         '
-        'AdxRibbonItem4
+        'AdxRibbonItemSimple
         '
-        Me.AdxRibbonItem4.Caption = "Simple"
-        Me.AdxRibbonItem4.Id = "adxRibbonItem_c829832c96ae4362b69483b4f6bb1a62"
-        Me.AdxRibbonItem4.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonItemSimple.Caption = "Simple"
+        Me.AdxRibbonItemSimple.Id = "adxRibbonItem_c829832c96ae4362b69483b4f6bb1a62"
+        Me.AdxRibbonItemSimple.ImageTransparentColor = System.Drawing.Color.Transparent
         '
-        'AdxRibbonItem5
+        'AdxRibbonItemAction
         '
-        Me.AdxRibbonItem5.Caption = "Action"
-        Me.AdxRibbonItem5.Id = "adxRibbonItem_da6f46c644464a96bf3af46b7f3c5166"
-        Me.AdxRibbonItem5.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonItemAction.Caption = "Action"
+        Me.AdxRibbonItemAction.Id = "adxRibbonItem_da6f46c644464a96bf3af46b7f3c5166"
+        Me.AdxRibbonItemAction.ImageTransparentColor = System.Drawing.Color.Transparent
         '
-        'AdxRibbonItem6
+        'AdxRibbonItemRaid
         '
-        Me.AdxRibbonItem6.Caption = "RAID"
-        Me.AdxRibbonItem6.Id = "adxRibbonItem_ea87bd101e2a440cb1198115de978dfb"
-        Me.AdxRibbonItem6.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonItemRaid.Caption = "RAID"
+        Me.AdxRibbonItemRaid.Id = "adxRibbonItem_ea87bd101e2a440cb1198115de978dfb"
+        Me.AdxRibbonItemRaid.ImageTransparentColor = System.Drawing.Color.Transparent
         '
         'AdxRibbonButtonRestoreTemplates
         '

@@ -56,10 +56,10 @@ Partial Public Class AddinModule
     Friend WithEvents AdxRibbonGroupAttendeeInfo As AddinExpress.MSO.ADXRibbonGroup
     Friend WithEvents AdxRibbonLabelAccepts As AddinExpress.MSO.ADXRibbonLabel
     Friend WithEvents AdxRibbonLabelNotResponded As AddinExpress.MSO.ADXRibbonLabel
-    Friend WithEvents AdxRibbonDropDown1 As AddinExpress.MSO.ADXRibbonDropDown
-    Friend WithEvents AdxRibbonItem4 As AddinExpress.MSO.ADXRibbonItem
-    Friend WithEvents AdxRibbonItem5 As AddinExpress.MSO.ADXRibbonItem
-    Friend WithEvents AdxRibbonItem6 As AddinExpress.MSO.ADXRibbonItem
+    Friend WithEvents AdxRibbonDropDownCreate As AddinExpress.MSO.ADXRibbonDropDown
+    Friend WithEvents AdxRibbonItemSimple As AddinExpress.MSO.ADXRibbonItem
+    Friend WithEvents AdxRibbonItemAction As AddinExpress.MSO.ADXRibbonItem
+    Friend WithEvents AdxRibbonItemRaid As AddinExpress.MSO.ADXRibbonItem
     ''' <summary>
     ''' Application-level Outlook events reach this module only through this WithEvents field.
     ''' </summary>
