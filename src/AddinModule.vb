@@ -31,7 +31,7 @@ Partial Public Class AddinModule
     ''' visible before the call, not whether the call succeeded.
     ''' </summary>
     <DllImport("user32.dll", EntryPoint:="ShowWindow")>
-    Public Shared Function ShowWindow(ByVal hwnd As IntPtr, ByVal fun As Integer) As Boolean
+    Public Shared Function ShowWindow(ByVal hwnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
     End Function
 
     ''' <summary>
