@@ -306,11 +306,11 @@ Partial Public Class AddinModule
                 AdxRibbonButtonNumInvitees.Caption = appt.Recipients.Count & IIf(appt.Recipients.Count = 1, " Invitee", " Invitees")
 
                 If hasAgenda(appt) Then
-                    AdxRibbonButton2.Caption = "Edit Agenda"
+                    AdxRibbonButtonAgenda.Caption = "Edit Agenda"
                     AdxRibbonButtonDeleteAgenda.Visible = True
                 Else
                     AdxRibbonButtonDeleteAgenda.Visible = False
-                    AdxRibbonButton2.Caption = "Create Agenda"
+                    AdxRibbonButtonAgenda.Caption = "Create Agenda"
 
                 End If
 
@@ -342,7 +342,7 @@ Partial Public Class AddinModule
         End If
     End Sub
 
-    Private Sub AdxRibbonButtonResetRegistration_OnClick(ByVal sender As System.Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As System.Boolean) Handles AdxRibbonButtonResetRegistration.OnClick
+    Private Sub AdxRibbonButtonSettings_OnClick(ByVal sender As System.Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As System.Boolean) Handles AdxRibbonButtonSettings.OnClick
         toggleRibbonGroupsViewed()
     End Sub
 
@@ -355,30 +355,30 @@ Partial Public Class AddinModule
         If ThisLicense.isActive Then
             Select Case ribbongroupview
                 Case 0 'Settings viewed
-                    AdxRibbonGroup2.Visible = True
+                    AdxRibbonGroupAgenda.Visible = True
                     AdxRibbonGroupSettings.Visible = False
-                    AdxRibbonButtonResetRegistration.Image = 9 'Set image to Min
+                    AdxRibbonButtonSettings.Image = 9 'Set image to Min
                     ribbongroupview = 1
                 Case 1 'Admin group viewed
-                    AdxRibbonGroup2.Visible = True
+                    AdxRibbonGroupAgenda.Visible = True
                     If (DEBUG) Then
                         AdxRibbonButtonToggleDebug.Caption = "Show Fewer Errors"
                     Else
                         AdxRibbonButtonToggleDebug.Caption = "Show All Errors"
                     End If
                     AdxRibbonGroupSettings.Visible = True
-                    AdxRibbonButtonResetRegistration.Image = 8 'Set image to Max
+                    AdxRibbonButtonSettings.Image = 8 'Set image to Max
                     ribbongroupview = 0
                     AdxRibbonGroupAttendeeInfo.Visible = True
                 Case Else 'Ribbon switched to Register
-                    AdxRibbonGroup2.Visible = True
+                    AdxRibbonGroupAgenda.Visible = True
                     AdxRibbonGroupSettings.Visible = False
                     AdxRibbonGroupAttendeeInfo.Visible = False
-                    AdxRibbonButtonResetRegistration.Image = 9 'Set image to Min
+                    AdxRibbonButtonSettings.Image = 9 'Set image to Min
                     ribbongroupview = 1
             End Select
         Else
-            AdxRibbonGroup2.Visible = False
+            AdxRibbonGroupAgenda.Visible = False
             AdxRibbonGroupAttendeeInfo.Visible = False
             AdxRibbonGroupSettings.Visible = True
 

@@ -31,7 +31,7 @@ Partial Public Class AddinModule
     ''' visible before the call, not whether the call succeeded.
     ''' </summary>
     <DllImport("user32.dll", EntryPoint:="ShowWindow")>
-    Public Shared Function ShowWindow(ByVal hwnd As IntPtr, ByVal fun As Integer) As Boolean
+    Public Shared Function ShowWindow(ByVal hwnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
     End Function
 
     ''' <summary>
@@ -40,8 +40,8 @@ Partial Public Class AddinModule
     ''' </summary>
     Private outlookItemEvents As OutlookItemEventsClassMF
     Friend WithEvents AdxRibbonTabOutlook As AddinExpress.MSO.ADXRibbonTab
-    Friend WithEvents AdxRibbonGroup2 As AddinExpress.MSO.ADXRibbonGroup
-    Friend WithEvents AdxRibbonButton2 As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents AdxRibbonGroupAgenda As AddinExpress.MSO.ADXRibbonGroup
+    Friend WithEvents AdxRibbonButtonAgenda As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonSetDefaultTemplate As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonEditDefaultTemplate As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonAbout As AddinExpress.MSO.ADXRibbonButton
@@ -56,10 +56,10 @@ Partial Public Class AddinModule
     Friend WithEvents AdxRibbonGroupAttendeeInfo As AddinExpress.MSO.ADXRibbonGroup
     Friend WithEvents AdxRibbonLabelAccepts As AddinExpress.MSO.ADXRibbonLabel
     Friend WithEvents AdxRibbonLabelNotResponded As AddinExpress.MSO.ADXRibbonLabel
-    Friend WithEvents AdxRibbonDropDown1 As AddinExpress.MSO.ADXRibbonDropDown
-    Friend WithEvents AdxRibbonItem4 As AddinExpress.MSO.ADXRibbonItem
-    Friend WithEvents AdxRibbonItem5 As AddinExpress.MSO.ADXRibbonItem
-    Friend WithEvents AdxRibbonItem6 As AddinExpress.MSO.ADXRibbonItem
+    Friend WithEvents AdxRibbonDropDownCreate As AddinExpress.MSO.ADXRibbonDropDown
+    Friend WithEvents AdxRibbonItemSimple As AddinExpress.MSO.ADXRibbonItem
+    Friend WithEvents AdxRibbonItemAction As AddinExpress.MSO.ADXRibbonItem
+    Friend WithEvents AdxRibbonItemRaid As AddinExpress.MSO.ADXRibbonItem
     ''' <summary>
     ''' Application-level Outlook events reach this module only through this WithEvents field.
     ''' </summary>
@@ -69,11 +69,11 @@ Partial Public Class AddinModule
     Friend WithEvents AdxRibbonTabWord As AddinExpress.MSO.ADXRibbonTab
     Friend WithEvents AdxRibbonGroupDateTime As AddinExpress.MSO.ADXRibbonGroup
     Friend WithEvents AdxRibbonGroupInvitees As AddinExpress.MSO.ADXRibbonGroup
-    Friend WithEvents AdxRibbonSplitButton2 As AddinExpress.MSO.ADXRibbonSplitButton
+    Friend WithEvents AdxRibbonSplitButtonAgendas As AddinExpress.MSO.ADXRibbonSplitButton
     Friend WithEvents AdxRibbonMenuBasic As AddinExpress.MSO.ADXRibbonMenu
-    Friend WithEvents AdxRibbonButton1 As AddinExpress.MSO.ADXRibbonButton
-    Friend WithEvents AdxRibbonButton3 As AddinExpress.MSO.ADXRibbonButton
-    Friend WithEvents AdxRibbonButton4 As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents AdxRibbonButtonBasicAgenda As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents AdxRibbonButtonActionItems As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents AdxRibbonButtonRida As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonCreateAndEmail As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonEmailInvitees As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonWordAbout As AddinExpress.MSO.ADXRibbonButton
@@ -82,7 +82,7 @@ Partial Public Class AddinModule
     Friend WithEvents AdxRibbonGroupActionList As AddinExpress.MSO.ADXRibbonGroup
     Friend WithEvents AdxRibbonButtondDuplicateRow As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonAddRaid As AddinExpress.MSO.ADXRibbonButton
-    Friend WithEvents AdxRibbonGroup3 As AddinExpress.MSO.ADXRibbonGroup
+    Friend WithEvents AdxRibbonGroupBasics As AddinExpress.MSO.ADXRibbonGroup
     Friend WithEvents AdxRibbonButtonSubject As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonLocation As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButtonStart As AddinExpress.MSO.ADXRibbonButton
@@ -126,8 +126,8 @@ Partial Public Class AddinModule
     Friend WithEvents AdxRibbonButtonDuplicateTask As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonButton6 As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents AdxRibbonGroupPath As AddinExpress.MSO.ADXRibbonGroup
-    Friend WithEvents AdxRibbonSplitButton1 As AddinExpress.MSO.ADXRibbonSplitButton
-    Friend WithEvents AdxRibbonMenu1 As AddinExpress.MSO.ADXRibbonMenu
+    Friend WithEvents AdxRibbonSplitButtonRooms As AddinExpress.MSO.ADXRibbonSplitButton
+    Friend WithEvents AdxRibbonMenuRooms As AddinExpress.MSO.ADXRibbonMenu
     Friend WithEvents AdxRibbonMenuSeparatorRooms As AddinExpress.MSO.ADXRibbonMenuSeparator
     ''' <summary>
     ''' Five fixed room slots, Rooms1 to Rooms5, with no sixth field. Code that fills them by

@@ -7,31 +7,31 @@ Partial Public Class AddinModule
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(AddinModule))
         Me.AdxRibbonTabOutlook = New AddinExpress.MSO.ADXRibbonTab(Me.components)
-        Me.AdxRibbonGroup2 = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
-        Me.AdxRibbonButton2 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonGroupAgenda = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
+        Me.AdxRibbonButtonAgenda = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.ImageListOutlook = New System.Windows.Forms.ImageList(Me.components)
-        Me.AdxRibbonSplitButton2 = New AddinExpress.MSO.ADXRibbonSplitButton(Me.components)
+        Me.AdxRibbonSplitButtonAgendas = New AddinExpress.MSO.ADXRibbonSplitButton(Me.components)
         Me.AdxRibbonMenuBasic = New AddinExpress.MSO.ADXRibbonMenu(Me.components)
-        Me.AdxRibbonButton1 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonButton3 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonButton4 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButtonBasicAgenda = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButtonActionItems = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButtonRida = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonCreateAndEmail = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonAttachAgendaToAppt = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonDeleteAgenda = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonDuplicateMeeting = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonButton5 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButtonFocusWordDoc = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonMeetingSummary = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonButtonResetRegistration = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButtonSettings = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonGroupInviteGroups = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
-        Me.AdxRibbonSplitButton1 = New AddinExpress.MSO.ADXRibbonSplitButton(Me.components)
-        Me.AdxRibbonMenu1 = New AddinExpress.MSO.ADXRibbonMenu(Me.components)
+        Me.AdxRibbonSplitButtonRooms = New AddinExpress.MSO.ADXRibbonSplitButton(Me.components)
+        Me.AdxRibbonMenuRooms = New AddinExpress.MSO.ADXRibbonMenu(Me.components)
         Me.AdxRibbonMenuSeparatorRooms = New AddinExpress.MSO.ADXRibbonMenuSeparator(Me.components)
         Me.AdxRibbonButtonRooms1 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonRooms2 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonRooms3 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonRooms4 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonRooms5 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonMenuSeparator1 = New AddinExpress.MSO.ADXRibbonMenuSeparator(Me.components)
+        Me.AdxRibbonMenuSeparatorRoomsSettings = New AddinExpress.MSO.ADXRibbonMenuSeparator(Me.components)
         Me.AdxRibbonButtonEdit = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonTest = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonFindAddressee = New AddinExpress.MSO.ADXRibbonButton(Me.components)
@@ -44,7 +44,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonPeople3 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonPeople4 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonPeople5 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonMenuSeparator2 = New AddinExpress.MSO.ADXRibbonMenuSeparator(Me.components)
+        Me.AdxRibbonMenuSeparatorTeamsSettings = New AddinExpress.MSO.ADXRibbonMenuSeparator(Me.components)
         Me.AdxRibbonButtonPeopleEdit = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonRemoveInvitee = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonNumInvitees = New AddinExpress.MSO.ADXRibbonButton(Me.components)
@@ -63,10 +63,10 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonEditDefaultTemplate = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonRegister = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonHelp = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonDropDown1 = New AddinExpress.MSO.ADXRibbonDropDown(Me.components)
-        Me.AdxRibbonItem4 = New AddinExpress.MSO.ADXRibbonItem(Me.components)
-        Me.AdxRibbonItem5 = New AddinExpress.MSO.ADXRibbonItem(Me.components)
-        Me.AdxRibbonItem6 = New AddinExpress.MSO.ADXRibbonItem(Me.components)
+        Me.AdxRibbonDropDownCreate = New AddinExpress.MSO.ADXRibbonDropDown(Me.components)
+        Me.AdxRibbonItemSimple = New AddinExpress.MSO.ADXRibbonItem(Me.components)
+        Me.AdxRibbonItemAction = New AddinExpress.MSO.ADXRibbonItem(Me.components)
+        Me.AdxRibbonItemRaid = New AddinExpress.MSO.ADXRibbonItem(Me.components)
         Me.AdxRibbonButtonRestoreTemplates = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonToggleDebug = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonMeetingSummaryBack = New AddinExpress.MSO.ADXRibbonButton(Me.components)
@@ -90,7 +90,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonWordTest = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonEditTemplate = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonWordMeetingSummary = New AddinExpress.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonGroup3 = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
+        Me.AdxRibbonGroupBasics = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
         Me.AdxRibbonButtonSubject = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonLocation = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.AdxRibbonButtonOrganizer = New AddinExpress.MSO.ADXRibbonButton(Me.components)
@@ -140,7 +140,7 @@ Partial Public Class AddinModule
         'AdxRibbonTabOutlook
         '
         Me.AdxRibbonTabOutlook.Caption = "CalmeDor"
-        Me.AdxRibbonTabOutlook.Controls.Add(Me.AdxRibbonGroup2)
+        Me.AdxRibbonTabOutlook.Controls.Add(Me.AdxRibbonGroupAgenda)
         Me.AdxRibbonTabOutlook.Controls.Add(Me.AdxRibbonGroupInviteGroups)
         Me.AdxRibbonTabOutlook.Controls.Add(Me.AdxRibbonGroupAttendeeInfo)
         Me.AdxRibbonTabOutlook.Controls.Add(Me.AdxRibbonGroupSettings)
@@ -148,30 +148,30 @@ Partial Public Class AddinModule
         Me.AdxRibbonTabOutlook.IdMso = "TabAppointment"
         Me.AdxRibbonTabOutlook.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonGroup2
+        'AdxRibbonGroupAgenda
         '
-        Me.AdxRibbonGroup2.Caption = "CalmeDor"
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButton2)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonSplitButton2)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonCreateAndEmail)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonAttachAgendaToAppt)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonDeleteAgenda)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonDuplicateMeeting)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButton5)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonMeetingSummary)
-        Me.AdxRibbonGroup2.Controls.Add(Me.AdxRibbonButtonResetRegistration)
-        Me.AdxRibbonGroup2.Id = "adxRibbonGroup_a6ea221885be40eebbd37e31dcc26ced"
-        Me.AdxRibbonGroup2.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonGroup2.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonGroupAgenda.Caption = "CalmeDor"
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonAgenda)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonSplitButtonAgendas)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonCreateAndEmail)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonAttachAgendaToAppt)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonDeleteAgenda)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonDuplicateMeeting)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonFocusWordDoc)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonMeetingSummary)
+        Me.AdxRibbonGroupAgenda.Controls.Add(Me.AdxRibbonButtonSettings)
+        Me.AdxRibbonGroupAgenda.Id = "adxRibbonGroup_a6ea221885be40eebbd37e31dcc26ced"
+        Me.AdxRibbonGroupAgenda.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonGroupAgenda.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonButton2
+        'AdxRibbonButtonAgenda
         '
-        Me.AdxRibbonButton2.Caption = "Create Agenda"
-        Me.AdxRibbonButton2.Id = "adxRibbonButton_900a9649a69f4c3f98c91f56cd62eb71"
-        Me.AdxRibbonButton2.Image = 4
-        Me.AdxRibbonButton2.ImageList = Me.ImageListOutlook
-        Me.AdxRibbonButton2.ImageTransparentColor = System.Drawing.Color.Violet
-        Me.AdxRibbonButton2.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButtonAgenda.Caption = "Create Agenda"
+        Me.AdxRibbonButtonAgenda.Id = "adxRibbonButton_900a9649a69f4c3f98c91f56cd62eb71"
+        Me.AdxRibbonButtonAgenda.Image = 4
+        Me.AdxRibbonButtonAgenda.ImageList = Me.ImageListOutlook
+        Me.AdxRibbonButtonAgenda.ImageTransparentColor = System.Drawing.Color.Violet
+        Me.AdxRibbonButtonAgenda.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'ImageListOutlook
         '
@@ -212,45 +212,45 @@ Partial Public Class AddinModule
         Me.ImageListOutlook.Images.SetKeyName(32, "Delete-32.png")
         Me.ImageListOutlook.Images.SetKeyName(33, "Attach Filled.png")
         '
-        'AdxRibbonSplitButton2
+        'AdxRibbonSplitButtonAgendas
         '
-        Me.AdxRibbonSplitButton2.Caption = "Agendas"
-        Me.AdxRibbonSplitButton2.Controls.Add(Me.AdxRibbonMenuBasic)
-        Me.AdxRibbonSplitButton2.Id = "adxRibbonSplitButton_730c3fb13b064e3887eb0ce643a9509a"
-        Me.AdxRibbonSplitButton2.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonSplitButton2.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
-        Me.AdxRibbonSplitButton2.Visible = False
+        Me.AdxRibbonSplitButtonAgendas.Caption = "Agendas"
+        Me.AdxRibbonSplitButtonAgendas.Controls.Add(Me.AdxRibbonMenuBasic)
+        Me.AdxRibbonSplitButtonAgendas.Id = "adxRibbonSplitButton_730c3fb13b064e3887eb0ce643a9509a"
+        Me.AdxRibbonSplitButtonAgendas.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonSplitButtonAgendas.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonSplitButtonAgendas.Visible = False
         '
         'AdxRibbonMenuBasic
         '
         Me.AdxRibbonMenuBasic.Caption = "Basic Agenda"
-        Me.AdxRibbonMenuBasic.Controls.Add(Me.AdxRibbonButton1)
-        Me.AdxRibbonMenuBasic.Controls.Add(Me.AdxRibbonButton3)
-        Me.AdxRibbonMenuBasic.Controls.Add(Me.AdxRibbonButton4)
+        Me.AdxRibbonMenuBasic.Controls.Add(Me.AdxRibbonButtonBasicAgenda)
+        Me.AdxRibbonMenuBasic.Controls.Add(Me.AdxRibbonButtonActionItems)
+        Me.AdxRibbonMenuBasic.Controls.Add(Me.AdxRibbonButtonRida)
         Me.AdxRibbonMenuBasic.Id = "adxRibbonMenu_f93874d898e946ef987abc12a9a50644"
         Me.AdxRibbonMenuBasic.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonMenuBasic.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonButton1
+        'AdxRibbonButtonBasicAgenda
         '
-        Me.AdxRibbonButton1.Caption = "Basic Agenda"
-        Me.AdxRibbonButton1.Id = "adxRibbonButton_5f4d28f1bc6e4d6e85aa7b2ee045f7d9"
-        Me.AdxRibbonButton1.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButton1.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButtonBasicAgenda.Caption = "Basic Agenda"
+        Me.AdxRibbonButtonBasicAgenda.Id = "adxRibbonButton_5f4d28f1bc6e4d6e85aa7b2ee045f7d9"
+        Me.AdxRibbonButtonBasicAgenda.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonButtonBasicAgenda.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonButton3
+        'AdxRibbonButtonActionItems
         '
-        Me.AdxRibbonButton3.Caption = "Action Items"
-        Me.AdxRibbonButton3.Id = "adxRibbonButton_a457f25e175e49b584f16eebd18b0681"
-        Me.AdxRibbonButton3.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButton3.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButtonActionItems.Caption = "Action Items"
+        Me.AdxRibbonButtonActionItems.Id = "adxRibbonButton_a457f25e175e49b584f16eebd18b0681"
+        Me.AdxRibbonButtonActionItems.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonButtonActionItems.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonButton4
+        'AdxRibbonButtonRida
         '
-        Me.AdxRibbonButton4.Caption = "RIDA"
-        Me.AdxRibbonButton4.Id = "adxRibbonButton_9fcabf22d8d44690be64b198c0ed8c13"
-        Me.AdxRibbonButton4.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButton4.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButtonRida.Caption = "RIDA"
+        Me.AdxRibbonButtonRida.Id = "adxRibbonButton_9fcabf22d8d44690be64b198c0ed8c13"
+        Me.AdxRibbonButtonRida.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonButtonRida.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonButtonCreateAndEmail
         '
@@ -290,13 +290,13 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonDuplicateMeeting.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonButtonDuplicateMeeting.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonButton5
+        'AdxRibbonButtonFocusWordDoc
         '
-        Me.AdxRibbonButton5.Caption = "Focus Word Doc"
-        Me.AdxRibbonButton5.Id = "adxRibbonButton_01514ecd660a4c82bcb621193a236033"
-        Me.AdxRibbonButton5.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButton5.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
-        Me.AdxRibbonButton5.Visible = False
+        Me.AdxRibbonButtonFocusWordDoc.Caption = "Focus Word Doc"
+        Me.AdxRibbonButtonFocusWordDoc.Id = "adxRibbonButton_01514ecd660a4c82bcb621193a236033"
+        Me.AdxRibbonButtonFocusWordDoc.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonButtonFocusWordDoc.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButtonFocusWordDoc.Visible = False
         '
         'AdxRibbonButtonMeetingSummary
         '
@@ -307,19 +307,19 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonMeetingSummary.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonButtonMeetingSummary.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonButtonResetRegistration
+        'AdxRibbonButtonSettings
         '
-        Me.AdxRibbonButtonResetRegistration.Caption = "Settings"
-        Me.AdxRibbonButtonResetRegistration.Id = "adxRibbonButton_e4a6fff922904f889cae0deee24ebe3a"
-        Me.AdxRibbonButtonResetRegistration.Image = 9
-        Me.AdxRibbonButtonResetRegistration.ImageList = Me.ImageListOutlook
-        Me.AdxRibbonButtonResetRegistration.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButtonResetRegistration.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButtonSettings.Caption = "Settings"
+        Me.AdxRibbonButtonSettings.Id = "adxRibbonButton_e4a6fff922904f889cae0deee24ebe3a"
+        Me.AdxRibbonButtonSettings.Image = 9
+        Me.AdxRibbonButtonSettings.ImageList = Me.ImageListOutlook
+        Me.AdxRibbonButtonSettings.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonButtonSettings.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonGroupInviteGroups
         '
         Me.AdxRibbonGroupInviteGroups.Caption = "Invitees"
-        Me.AdxRibbonGroupInviteGroups.Controls.Add(Me.AdxRibbonSplitButton1)
+        Me.AdxRibbonGroupInviteGroups.Controls.Add(Me.AdxRibbonSplitButtonRooms)
         Me.AdxRibbonGroupInviteGroups.Controls.Add(Me.AdxRibbonButtonTest)
         Me.AdxRibbonGroupInviteGroups.Controls.Add(Me.AdxRibbonFindAddressee)
         Me.AdxRibbonGroupInviteGroups.Controls.Add(Me.AdxRibbonButtonSortInvitees)
@@ -330,31 +330,31 @@ Partial Public Class AddinModule
         Me.AdxRibbonGroupInviteGroups.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonGroupInviteGroups.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonSplitButton1
+        'AdxRibbonSplitButtonRooms
         '
-        Me.AdxRibbonSplitButton1.Caption = "Find Room"
-        Me.AdxRibbonSplitButton1.Controls.Add(Me.AdxRibbonMenu1)
-        Me.AdxRibbonSplitButton1.Id = "adxRibbonSplitButton_f6fd96e530864a1495d97863899d54d4"
-        Me.AdxRibbonSplitButton1.Image = 22
-        Me.AdxRibbonSplitButton1.ImageList = Me.ImageListOutlook
-        Me.AdxRibbonSplitButton1.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonSplitButton1.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
-        Me.AdxRibbonSplitButton1.ToggleButton = True
+        Me.AdxRibbonSplitButtonRooms.Caption = "Find Room"
+        Me.AdxRibbonSplitButtonRooms.Controls.Add(Me.AdxRibbonMenuRooms)
+        Me.AdxRibbonSplitButtonRooms.Id = "adxRibbonSplitButton_f6fd96e530864a1495d97863899d54d4"
+        Me.AdxRibbonSplitButtonRooms.Image = 22
+        Me.AdxRibbonSplitButtonRooms.ImageList = Me.ImageListOutlook
+        Me.AdxRibbonSplitButtonRooms.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonSplitButtonRooms.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonSplitButtonRooms.ToggleButton = True
         '
-        'AdxRibbonMenu1
+        'AdxRibbonMenuRooms
         '
-        Me.AdxRibbonMenu1.Caption = "AdxRibbonMenu1"
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonMenuSeparatorRooms)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonButtonRooms1)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonButtonRooms2)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonButtonRooms3)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonButtonRooms4)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonButtonRooms5)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonMenuSeparator1)
-        Me.AdxRibbonMenu1.Controls.Add(Me.AdxRibbonButtonEdit)
-        Me.AdxRibbonMenu1.Id = "adxRibbonMenu_4853438c2a514fdcb450b80ffcec424e"
-        Me.AdxRibbonMenu1.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonMenu1.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonMenuRooms.Caption = "AdxRibbonMenu1"
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonMenuSeparatorRooms)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonButtonRooms1)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonButtonRooms2)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonButtonRooms3)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonButtonRooms4)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonButtonRooms5)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonMenuSeparatorRoomsSettings)
+        Me.AdxRibbonMenuRooms.Controls.Add(Me.AdxRibbonButtonEdit)
+        Me.AdxRibbonMenuRooms.Id = "adxRibbonMenu_4853438c2a514fdcb450b80ffcec424e"
+        Me.AdxRibbonMenuRooms.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonMenuRooms.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonMenuSeparatorRooms
         '
@@ -402,11 +402,11 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonRooms5.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         Me.AdxRibbonButtonRooms5.Tag = 10
         '
-        'AdxRibbonMenuSeparator1
+        'AdxRibbonMenuSeparatorRoomsSettings
         '
-        Me.AdxRibbonMenuSeparator1.Caption = "Settings"
-        Me.AdxRibbonMenuSeparator1.Id = "adxRibbonMenuSeparator_49c3528f995c4c5d94675851563a421b"
-        Me.AdxRibbonMenuSeparator1.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonMenuSeparatorRoomsSettings.Caption = "Settings"
+        Me.AdxRibbonMenuSeparatorRoomsSettings.Id = "adxRibbonMenuSeparator_49c3528f995c4c5d94675851563a421b"
+        Me.AdxRibbonMenuSeparatorRoomsSettings.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonButtonEdit
         '
@@ -462,7 +462,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonMenuTeams.Controls.Add(Me.AdxRibbonButtonPeople3)
         Me.AdxRibbonMenuTeams.Controls.Add(Me.AdxRibbonButtonPeople4)
         Me.AdxRibbonMenuTeams.Controls.Add(Me.AdxRibbonButtonPeople5)
-        Me.AdxRibbonMenuTeams.Controls.Add(Me.AdxRibbonMenuSeparator2)
+        Me.AdxRibbonMenuTeams.Controls.Add(Me.AdxRibbonMenuSeparatorTeamsSettings)
         Me.AdxRibbonMenuTeams.Controls.Add(Me.AdxRibbonButtonPeopleEdit)
         Me.AdxRibbonMenuTeams.Id = "adxRibbonMenu_d66e116d403e4c1a975cc2545a2c03d4"
         Me.AdxRibbonMenuTeams.ImageTransparentColor = System.Drawing.Color.Transparent
@@ -509,11 +509,11 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonPeople5.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonButtonPeople5.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonMenuSeparator2
+        'AdxRibbonMenuSeparatorTeamsSettings
         '
-        Me.AdxRibbonMenuSeparator2.Caption = "Settings"
-        Me.AdxRibbonMenuSeparator2.Id = "adxRibbonMenuSeparator_36557e866d6e4b93b0ffe70687975b3f"
-        Me.AdxRibbonMenuSeparator2.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonMenuSeparatorTeamsSettings.Caption = "Settings"
+        Me.AdxRibbonMenuSeparatorTeamsSettings.Id = "adxRibbonMenuSeparator_36557e866d6e4b93b0ffe70687975b3f"
+        Me.AdxRibbonMenuSeparatorTeamsSettings.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonButtonPeopleEdit
         '
@@ -618,7 +618,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonButtonEditDefaultTemplate)
         Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonButtonRegister)
         Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonButtonHelp)
-        Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonDropDown1)
+        Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonDropDownCreate)
         Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonButtonRestoreTemplates)
         Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonButtonToggleDebug)
         Me.AdxRibbonGroupSettings.Controls.Add(Me.AdxRibbonButtonMeetingSummaryBack)
@@ -666,36 +666,36 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonHelp.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonButtonHelp.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonDropDown1
+        'AdxRibbonDropDownCreate
         '
-        Me.AdxRibbonDropDown1.Caption = "Create"
-        Me.AdxRibbonDropDown1.Id = "adxRibbonDropDown_b8de453b620f4ffaa6940dfe98840634"
-        Me.AdxRibbonDropDown1.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonDropDown1.Items.Add(Me.AdxRibbonItem4)
-        Me.AdxRibbonDropDown1.Items.Add(Me.AdxRibbonItem5)
-        Me.AdxRibbonDropDown1.Items.Add(Me.AdxRibbonItem6)
-        Me.AdxRibbonDropDown1.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
-        Me.AdxRibbonDropDown1.SelectedItemId = "adxRibbonItem_ea87bd101e2a440cb1198115de978dfb"
-        Me.AdxRibbonDropDown1.ShowCaption = False
-        Me.AdxRibbonDropDown1.Visible = False
+        Me.AdxRibbonDropDownCreate.Caption = "Create"
+        Me.AdxRibbonDropDownCreate.Id = "adxRibbonDropDown_b8de453b620f4ffaa6940dfe98840634"
+        Me.AdxRibbonDropDownCreate.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonDropDownCreate.Items.Add(Me.AdxRibbonItemSimple)
+        Me.AdxRibbonDropDownCreate.Items.Add(Me.AdxRibbonItemAction)
+        Me.AdxRibbonDropDownCreate.Items.Add(Me.AdxRibbonItemRaid)
+        Me.AdxRibbonDropDownCreate.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrOutlookAppointment, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonDropDownCreate.SelectedItemId = "adxRibbonItem_ea87bd101e2a440cb1198115de978dfb"
+        Me.AdxRibbonDropDownCreate.ShowCaption = False
+        Me.AdxRibbonDropDownCreate.Visible = False
         '
-        'AdxRibbonItem4
+        'AdxRibbonItemSimple
         '
-        Me.AdxRibbonItem4.Caption = "Simple"
-        Me.AdxRibbonItem4.Id = "adxRibbonItem_c829832c96ae4362b69483b4f6bb1a62"
-        Me.AdxRibbonItem4.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonItemSimple.Caption = "Simple"
+        Me.AdxRibbonItemSimple.Id = "adxRibbonItem_c829832c96ae4362b69483b4f6bb1a62"
+        Me.AdxRibbonItemSimple.ImageTransparentColor = System.Drawing.Color.Transparent
         '
-        'AdxRibbonItem5
+        'AdxRibbonItemAction
         '
-        Me.AdxRibbonItem5.Caption = "Action"
-        Me.AdxRibbonItem5.Id = "adxRibbonItem_da6f46c644464a96bf3af46b7f3c5166"
-        Me.AdxRibbonItem5.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonItemAction.Caption = "Action"
+        Me.AdxRibbonItemAction.Id = "adxRibbonItem_da6f46c644464a96bf3af46b7f3c5166"
+        Me.AdxRibbonItemAction.ImageTransparentColor = System.Drawing.Color.Transparent
         '
-        'AdxRibbonItem6
+        'AdxRibbonItemRaid
         '
-        Me.AdxRibbonItem6.Caption = "RAID"
-        Me.AdxRibbonItem6.Id = "adxRibbonItem_ea87bd101e2a440cb1198115de978dfb"
-        Me.AdxRibbonItem6.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonItemRaid.Caption = "RAID"
+        Me.AdxRibbonItemRaid.Id = "adxRibbonItem_ea87bd101e2a440cb1198115de978dfb"
+        Me.AdxRibbonItemRaid.ImageTransparentColor = System.Drawing.Color.Transparent
         '
         'AdxRibbonButtonRestoreTemplates
         '
@@ -767,7 +767,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonTabWord.Caption = "CALMEDOR"
         Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroupActionList)
         Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroupTools)
-        Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroup3)
+        Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroupBasics)
         Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroupDateTime)
         Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroupInvitees)
         Me.AdxRibbonTabWord.Controls.Add(Me.AdxRibbonGroupInformation)
@@ -901,20 +901,20 @@ Partial Public Class AddinModule
         Me.AdxRibbonButtonWordMeetingSummary.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.AdxRibbonButtonWordMeetingSummary.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrWordDocument, AddinExpress.MSO.ADXRibbons)
         '
-        'AdxRibbonGroup3
+        'AdxRibbonGroupBasics
         '
-        Me.AdxRibbonGroup3.Caption = "Edit Template-Basics"
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonSubject)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonLocation)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonOrganizer)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonBody)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonCallinNumber)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonCallInCode)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonOnlineLink)
-        Me.AdxRibbonGroup3.Controls.Add(Me.AdxRibbonButtonCategories)
-        Me.AdxRibbonGroup3.Id = "adxRibbonGroup_7635ed9b96bb414294b4b623fa52d085"
-        Me.AdxRibbonGroup3.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonGroup3.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrWordDocument, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonGroupBasics.Caption = "Edit Template-Basics"
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonSubject)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonLocation)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonOrganizer)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonBody)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonCallinNumber)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonCallInCode)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonOnlineLink)
+        Me.AdxRibbonGroupBasics.Controls.Add(Me.AdxRibbonButtonCategories)
+        Me.AdxRibbonGroupBasics.Id = "adxRibbonGroup_7635ed9b96bb414294b4b623fa52d085"
+        Me.AdxRibbonGroupBasics.ImageTransparentColor = System.Drawing.Color.Transparent
+        Me.AdxRibbonGroupBasics.Ribbons = CType(AddinExpress.MSO.ADXRibbons.msrWordDocument, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonButtonSubject
         '
